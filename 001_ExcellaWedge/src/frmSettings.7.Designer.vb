@@ -1,0 +1,72 @@
+Partial Class frmSettings
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents UltraLabel13 As System.Windows.Forms.Label
+    Friend WithEvents UltraLabel10 As System.Windows.Forms.Label
+    Friend WithEvents UltraLabel12 As System.Windows.Forms.Label
+
+    Friend WithEvents txtConfirmPass As System.Windows.Forms.TextBox
+    Friend WithEvents txtNewPass As System.Windows.Forms.TextBox
+    Friend WithEvents txtOldPass As System.Windows.Forms.TextBox
+    Friend WithEvents btnAddChequeCustomDesign As System.Windows.Forms.Button
+    Friend WithEvents btnAddMSRCustomDesign As System.Windows.Forms.Button
+    Friend WithEvents chkAddAccNo As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAddBsbNo As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAddChequeNo As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAddTimeToFileName As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAddDateToFileName As System.Windows.Forms.CheckBox
+    Friend WithEvents txtBackImageSuffix As System.Windows.Forms.TextBox
+    Friend WithEvents UltraLabel30 As System.Windows.Forms.Label
+    Friend WithEvents txtFrontImageSuffix As System.Windows.Forms.TextBox
+    Friend WithEvents UltraLabel29 As System.Windows.Forms.Label
+    Friend WithEvents UltraGroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraCheckEditor3 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraCheckEditor4 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraCheckEditor5 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraCheckEditor6 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraCheckEditor7 As System.Windows.Forms.CheckBox
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents UltraLabel15 As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents UltraLabel16 As System.Windows.Forms.Label
+    Friend WithEvents UltraButton2 As System.Windows.Forms.Button
+    Friend WithEvents RichTextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents UltraLabel17 As System.Windows.Forms.Label
+    Friend WithEvents RichTextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents UltraGroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton
+    Friend WithEvents UltraGroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraButton3 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton4 As System.Windows.Forms.Button
+    Friend WithEvents UltraGroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraButton5 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton6 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton7 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton8 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton9 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton10 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton11 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton12 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton13 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton14 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton15 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton16 As System.Windows.Forms.Button
+    Friend WithEvents RichTextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents UltraCheckEditor8 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraGroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraCheckEditor9 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraCheckEditor10 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraCheckEditor11 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraCheckEditor12 As System.Windows.Forms.CheckBox
+    Friend WithEvents UltraGroupBox9 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraButton17 As System.Windows.Forms.Button
+    Friend WithEvents UltraTextEditor1 As System.Windows.Forms.TextBox
+    Friend WithEvents UltraButton18 As System.Windows.Forms.Button
+    Friend WithEvents UltraButton19 As System.Windows.Forms.Button
+    Friend WithEvents UltraGroupBox10 As System.Windows.Forms.GroupBox
+    Friend WithEvents UltraButton20 As System.Windows.Forms.Button
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+
+End Class
