@@ -25,21 +25,21 @@ Module modScanning
             dpProcess.Printing.Front.Message = GetChequePrintTextFront(dtStart)
             ' IIf maps the setting to an index into the font array: True picks Large (1), False
             ' picks Normal (0).
-            dpProcess.Printing.Front.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Normal, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingFrontLarge, 1, 0))
+            dpProcess.Printing.Front.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Small, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingFrontLarge, 1, 0))
             ' Array.IndexOf is an exact, case-sensitive match. A style other than "Normal", "Bold"
             ' or "Wide" gives -1, which throws IndexOutOfRangeException. The Catch below logs it
             ' and nothing is scanned.
             dpProcess.Printing.Front.Style = New VeldaNo.PrintStyle() {VeldaNo.PrintStyle.Normal, VeldaNo.PrintStyle.Bold, VeldaNo.PrintStyle.Wide}(System.Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingFrontStyle))
             dpProcess.Printing.Back.Message = GetChequePrintTextBack(dtStart)
-            dpProcess.Printing.Back.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Normal, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingBackLarge, 1, 0))
+            dpProcess.Printing.Back.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Small, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingBackLarge, 1, 0))
             dpProcess.Printing.Back.Style = New VeldaNo.PrintStyle() {VeldaNo.PrintStyle.Normal, VeldaNo.PrintStyle.Bold, VeldaNo.PrintStyle.Wide}(System.Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingBackStyle))
             ' Endorsement is only requested when the setting is on and the device reports Front or
             ' All. A Back-only device never prints the front text. The flags are OR'ed, so front
             ' and back can both be set.
-            If Settings.ChequePrintingFrontOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Front Or dcCaps.Endorse = VeldaNo.FrontBackCaps.All) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Front
-            If Settings.ChequePrintingBackOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Back Or dcCaps.Endorse = VeldaNo.FrontBackCaps.All) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Back
-            ' None makes this call take the document from the manual feeder.
-            dpProcess.Process.DocumentFeed = VeldaNo.ProcessDocumentFeed.None
+            If Settings.ChequePrintingFrontOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Front Or dcCaps.Endorse = VeldaNo.FrontBackCaps.Both) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Front
+            If Settings.ChequePrintingBackOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Back Or dcCaps.Endorse = VeldaNo.FrontBackCaps.Both) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Back
+            ' Manual makes this call take the document from the manual feeder.
+            dpProcess.Process.DocumentFeed = VeldaNo.ProcessDocumentFeed.Manual
 
             'Process document
             Dim prResult As VeldaNo.ProcessResult = dDevice.ProcessDocument(dpProcess)
@@ -84,13 +84,13 @@ Module modScanning
             'Set paramaters
             dpProcess.Images.MonochromeFilterOffset = 1
             dpProcess.Printing.Front.Message = GetChequePrintTextFront(dtStart)
-            dpProcess.Printing.Front.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Normal, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingFrontLarge, 1, 0))
+            dpProcess.Printing.Front.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Small, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingFrontLarge, 1, 0))
             dpProcess.Printing.Front.Style = New VeldaNo.PrintStyle() {VeldaNo.PrintStyle.Normal, VeldaNo.PrintStyle.Bold, VeldaNo.PrintStyle.Wide}(System.Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingFrontStyle))
             dpProcess.Printing.Back.Message = GetChequePrintTextBack(dtStart)
-            dpProcess.Printing.Back.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Normal, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingBackLarge, 1, 0))
+            dpProcess.Printing.Back.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Small, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingBackLarge, 1, 0))
             dpProcess.Printing.Back.Style = New VeldaNo.PrintStyle() {VeldaNo.PrintStyle.Normal, VeldaNo.PrintStyle.Bold, VeldaNo.PrintStyle.Wide}(System.Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingBackStyle))
-            If Settings.ChequePrintingFrontOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Front Or dcCaps.Endorse = VeldaNo.FrontBackCaps.All) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Front
-            If Settings.ChequePrintingBackOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Back Or dcCaps.Endorse = VeldaNo.FrontBackCaps.All) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Back
+            If Settings.ChequePrintingFrontOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Front Or dcCaps.Endorse = VeldaNo.FrontBackCaps.Both) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Front
+            If Settings.ChequePrintingBackOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Back Or dcCaps.Endorse = VeldaNo.FrontBackCaps.Both) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Back
 
             'Process document(s)
             Dim dsStatus As VeldaNo.DeviceStatus
@@ -98,7 +98,7 @@ Module modScanning
             Dim intScanCount As Integer
             Do
                 'Call Process Document
-                dpProcess.Process.DocumentFeed = VeldaNo.ProcessDocumentFeed.AutoFeeder
+                dpProcess.Process.DocumentFeed = VeldaNo.ProcessDocumentFeed.Autofeed
                 prResult = dDevice.ProcessDocument(dpProcess)
                 ' A missing result ends the whole batch, even with documents still loaded.
                 If prResult Is Nothing Then Exit Sub
@@ -113,7 +113,7 @@ Module modScanning
 
                 'Check status
                 dsStatus = dDevice.ReadDeviceStatus()
-            Loop Until dsStatus.AutoFeeder <> VeldaNo.FeederState.Loaded Or prResult.CommandStatus.ReturnCode <> 0
+            Loop Until dsStatus.AutoFeeder <> VeldaNo.FeederState.DocumentPresent Or prResult.CommandStatus.ReturnCode <> 0
         Catch ex2 As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
@@ -142,7 +142,7 @@ Module modScanning
                 End If
             End If
             dpProcess.Images.MonochromeFilterOffset = 1
-            dpProcess.Process.DocumentFeed = VeldaNo.ProcessDocumentFeed.IDCardFeed
+            dpProcess.Process.DocumentFeed = VeldaNo.ProcessDocumentFeed.IDCard
 
             'Process document
             Dim prResult As VeldaNo.ProcessResult = dDevice.ProcessDocument(dpProcess)
@@ -215,15 +215,15 @@ Module modScanning
         'Set paramaters
         dpProcess.Images.MonochromeFilterOffset = 1
         dpProcess.Printing.Front.Message = GetChequePrintTextFront(dtStart)
-        dpProcess.Printing.Front.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Normal, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingFrontLarge, 1, 0))
+        dpProcess.Printing.Front.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Small, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingFrontLarge, 1, 0))
         ' The same exact-match rule for the style setting applies. Here a failure is not logged
         ' locally.
         dpProcess.Printing.Front.Style = New VeldaNo.PrintStyle() {VeldaNo.PrintStyle.Normal, VeldaNo.PrintStyle.Bold, VeldaNo.PrintStyle.Wide}(System.Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingFrontStyle))
         dpProcess.Printing.Back.Message = GetChequePrintTextBack(dtStart)
-        dpProcess.Printing.Back.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Normal, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingBackLarge, 1, 0))
+        dpProcess.Printing.Back.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Small, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingBackLarge, 1, 0))
         dpProcess.Printing.Back.Style = New VeldaNo.PrintStyle() {VeldaNo.PrintStyle.Normal, VeldaNo.PrintStyle.Bold, VeldaNo.PrintStyle.Wide}(System.Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingBackStyle))
-        If Settings.ChequePrintingFrontOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Front Or dcCaps.Endorse = VeldaNo.FrontBackCaps.All) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Front
-        If Settings.ChequePrintingBackOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Back Or dcCaps.Endorse = VeldaNo.FrontBackCaps.All) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Back
+        If Settings.ChequePrintingFrontOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Front Or dcCaps.Endorse = VeldaNo.FrontBackCaps.Both) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Front
+        If Settings.ChequePrintingBackOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Back Or dcCaps.Endorse = VeldaNo.FrontBackCaps.Both) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Back
 
         'Process document
         Log.Write(Log.LogLevel.Verbose, "Processing document...")
@@ -352,15 +352,15 @@ Module modScanning
                 'If doc found in manual then process
                 'Use currently active feeder in case of newer model scanners that can have documents loaded and scanned automatically
                 'e.g. manual feeder document should override auto feeder documents
-                If dsStatus.ManualFeeder = VeldaNo.FeederState.Loaded Then PerformChequeManualScan(dDevice, dsStatus.ExpressEnabled)
+                If dsStatus.ManualFeeder = VeldaNo.FeederState.DocumentPresent Then PerformChequeManualScan(dDevice, dsStatus.ExpressEnabled)
                 ' Status is re-read after each batch. If a batch ends while documents are still
                 ' loaded, for example after a failed document, another batch starts.
-                While dsStatus.AutoFeeder = VeldaNo.FeederState.Loaded
+                While dsStatus.AutoFeeder = VeldaNo.FeederState.DocumentPresent
                     PerformChequeAutoScan(dDevice, dsStatus.ExpressEnabled)
                     dsStatus = dDevice.ReadDeviceStatus()
                 End While
                 ' The ID card feeder is checked only after the auto feeder is no longer Loaded.
-                If dsStatus.IDFeeder = VeldaNo.FeederState.Loaded Then PerformIDCardScan(dDevice)
+                If dsStatus.IDFeeder = VeldaNo.FeederState.DocumentPresent Then PerformIDCardScan(dDevice)
 
                 'Process MSR if enabled
                 If dDevice.DeviceSupportsMSR Then PerformMSRScan(dDevice)

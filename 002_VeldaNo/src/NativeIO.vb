@@ -291,4 +291,94 @@ Friend Class NativeIO
         Me.Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub
+
+    ''' <summary>
+    ''' The names of the scanner's device files, as CreateUsbDevice opens them: the DOS device names that
+    ''' QueryDosDevice lists, of those the scanner's driver makes.
+    ''' </summary>
+    Public Shared Function EnumerateDeviceNames() As List(Of String)
+        Dim lstNames As New List(Of String)
+        Dim intSize As Integer = 65536
+        Dim abytNames As Byte()
+        Dim intLength As Integer
+
+        Do
+            abytNames = New Byte(intSize - 1) {}
+            intLength = QueryDosDevice(Nothing, abytNames, intSize)
+            If intLength <> 0 Then Exit Do
+            ' 122 = ERROR_INSUFFICIENT_BUFFER
+            Dim intError As Integer = Marshal.GetLastWin32Error()
+            If intError <> 122 Then Throw New IO.IOException("Failed to list devices. GetLastError=" & intError, New Win32Exception(intError))
+            intSize *= 2
+        Loop
+
+        For Each strName As String In Text.Encoding.ASCII.GetString(abytNames, 0, intLength).Split(ChrW(0))
+            If strName.StartsWith("Excella", StringComparison.OrdinalIgnoreCase) Then lstNames.Add(strName)
+        Next
+        lstNames.Sort(StringComparer.OrdinalIgnoreCase)
+        Return lstNames
+    End Function
+
+    <Flags()> Private Enum EFileAccess As UInteger
+        GenericRead = &H80000000UI
+        GenericWrite = &H40000000UI
+    End Enum
+
+    <Flags()> Private Enum EFileShare As UInteger
+        FILE_SHARE_NONE = 0
+        FILE_SHARE_READ = 1
+        FILE_SHARE_WRITE = 2
+    End Enum
+
+    Private Enum ECreationDisposition As UInteger
+        OPEN_EXISTING = 3
+    End Enum
+
+    <Flags()> Private Enum EFileAttributes As UInteger
+        FILE_FLAG_OVERLAPPED = &H40000000UI
+    End Enum
+
+    <DllImport("kernel32.dll", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Private Shared Function CreateFile(ByVal lpFileName As String, ByVal dwDesiredAccess As EFileAccess, ByVal dwShareMode As EFileShare, ByVal lpSecurityAttributes As IntPtr, ByVal dwCreationDisposition As ECreationDisposition, ByVal dwFlagsAndAttributes As EFileAttributes, ByVal hTemplateFile As IntPtr) As Microsoft.Win32.SafeHandles.SafeFileHandle
+    End Function
+
+    <DllImport("kernel32.dll", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Private Shared Function CreateEvent(ByVal lpEventAttributes As IntPtr, ByVal bManualReset As Boolean, ByVal bInitialState As Boolean, ByVal lpName As String) As IntPtr
+    End Function
+
+    <DllImport("kernel32.dll", SetLastError:=True)>
+    Private Shared Function ResetEvent(ByVal hEvent As IntPtr) As Boolean
+    End Function
+
+    <DllImport("kernel32.dll", SetLastError:=True)>
+    Private Shared Function ReadFile(ByVal hFile As Microsoft.Win32.SafeHandles.SafeFileHandle, ByVal lpBuffer As IntPtr, ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByRef lpOverlapped As Threading.NativeOverlapped) As Boolean
+    End Function
+
+    <DllImport("kernel32.dll", SetLastError:=True)>
+    Private Shared Function WriteFile(ByVal hFile As Microsoft.Win32.SafeHandles.SafeFileHandle, ByVal lpBuffer As IntPtr, ByVal nNumberOfBytesToWrite As Integer, ByRef lpNumberOfBytesWritten As Integer, ByRef lpOverlapped As Threading.NativeOverlapped) As Boolean
+    End Function
+
+    <DllImport("kernel32.dll", SetLastError:=True)>
+    Private Shared Function WaitForSingleObject(ByVal hHandle As IntPtr, ByVal dwMilliseconds As UInt32) As UInt32
+    End Function
+
+    <DllImport("kernel32.dll", SetLastError:=True)>
+    Private Shared Function CancelIoEx(ByVal hFile As Microsoft.Win32.SafeHandles.SafeFileHandle, ByRef lpOverlapped As Threading.NativeOverlapped) As Boolean
+    End Function
+
+    <DllImport("kernel32.dll", SetLastError:=True)>
+    Private Shared Function GetOverlappedResult(ByVal hFile As Microsoft.Win32.SafeHandles.SafeFileHandle, ByRef lpOverlapped As Threading.NativeOverlapped, ByRef lpNumberOfBytesTransferred As Integer, ByVal bWait As Boolean) As Boolean
+    End Function
+
+    <DllImport("kernel32.dll", SetLastError:=True)>
+    Private Shared Function DeviceIoControl(ByVal hDevice As Microsoft.Win32.SafeHandles.SafeFileHandle, ByVal dwIoControlCode As UInt32, ByVal lpInBuffer As IntPtr, ByVal nInBufferSize As UInt32, ByVal lpOutBuffer As IntPtr, ByVal nOutBufferSize As UInt32, ByRef lpBytesReturned As UInt32, ByRef lpOverlapped As Threading.NativeOverlapped) As Boolean
+    End Function
+
+    <DllImport("kernel32.dll", SetLastError:=True)>
+    Private Shared Function CloseHandle(ByVal hObject As IntPtr) As Boolean
+    End Function
+
+    <DllImport("kernel32.dll", CharSet:=CharSet.Ansi, SetLastError:=True)>
+    Private Shared Function QueryDosDevice(ByVal lpDeviceName As String, ByVal lpTargetPath As Byte(), ByVal ucchMax As Integer) As Integer
+    End Function
 End Class

@@ -1,0 +1,18 @@
+#!/usr/bin/env bash
+# Builds the stand-ins, the three parts and the tests, then runs the tests under Mono.
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+for p in 002_VeldaNo/src/VeldaNo.vbproj tests/Tests.vbproj; do
+  dotnet build -nologo -v q "$p"
+done
+[ "${1:-}" = "--no-test" ] && exit 0
+runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+set +e
+mono "$runner" tests/bin/Debug/net48/Tests.dll -noshadow -parallel none | tee /tmp/xunit-out.txt
+rc=${PIPESTATUS[0]}
+set -e
+# The plain closing line that CI reads.
+sed -nE 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \2 \3 \4/p' /tmp/xunit-out.txt |
+  awk '{ t+=$1; e+=$2; f+=$3; s+=$4 } END { printf "%d passed, %d failed, %d skipped\n", t-e-f-s, f+e, s }'
+exit $rc
