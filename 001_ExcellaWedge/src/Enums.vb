@@ -55,4 +55,15 @@ End Enum
 Public Enum DocumentTypeEnum
     Debit
     Credit
+    Cheque
+End Enum
+
+''' <summary>
+''' The side of a MICR field that is filled or truncated, numbered as the fill direction and the
+''' truncate combos number them.
+''' </summary>
+Public Enum Direction
+    Left
+    Right
+    Both
 End Enum

@@ -373,7 +373,7 @@ Implements IDisposable
     Public Function TestAifSave() As Boolean
         ' Always true when AIF output is off. Otherwise it needs amount capture, an output folder
         ' and both images. SaveAif also needs a non-empty code line.
-        Return Settings.AifMode = AifMode.None OrElse _
+        Return Settings.AifMode = AifMode.Disabled OrElse _
                (Settings.ImagePreviewCaptureAmount AndAlso _
                 Not String.IsNullOrEmpty([Settings].AifUploadOutputFolder) AndAlso _
                 Not Front Is Nothing AndAlso _
@@ -516,7 +516,7 @@ Implements IDisposable
 
         ' This guard matches TestAifSave and also needs a non-empty code line. Returning before
         ' GetNextSequence means a skipped record uses no sequence number.
-        If Settings.AifMode = AifMode.None OrElse _
+        If Settings.AifMode = AifMode.Disabled OrElse _
            Not Settings.ImagePreviewCaptureAmount OrElse _
            String.IsNullOrEmpty(Settings.AifUploadOutputFolder) OrElse _
            Front Is Nothing OrElse _
@@ -644,12 +644,12 @@ Implements IDisposable
         Dim vpProcessor As New VariableProcessor(strFormat)
         ' Each code character maps to its value: "%" to itself, p prefix, s serial, n sequence, d
         ' date as yyyyMMdd, t time as HHmmssfff.
-        vpProcessor.GetLambda()("%"c) = "%"
-        vpProcessor.GetLambda()("p"c) = strPrefix
-        vpProcessor.GetLambda()("s"c) = strSerial
-        vpProcessor.GetLambda()("n"c) = intSequence.ToString()
-        vpProcessor.GetLambda()("d"c) = dtNow.ToString("yyyyMMdd")
-        vpProcessor.GetLambda()("t"c) = dtNow.ToString("HHmmssfff")
+        vpProcessor("%"c) = "%"
+        vpProcessor("p"c) = strPrefix
+        vpProcessor("s"c) = strSerial
+        vpProcessor("n"c) = intSequence.ToString()
+        vpProcessor("d"c) = dtNow.ToString("yyyyMMdd")
+        vpProcessor("t"c) = dtNow.ToString("HHmmssfff")
 
         Dim strOutput As String = vpProcessor.Process()
 

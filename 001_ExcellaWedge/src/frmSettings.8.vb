@@ -136,7 +136,7 @@ Partial Friend Class frmSettings
             ElseIf rbAppModeMultiServer.Checked Then
                 clsSettings.CurrentApplicationMode = ApplicationMode.TerminalServices
             End If
-            If (origAppMode = ApplicationMode.SingleUser Or origAppMode = ApplicationMode.SingleUserSilent) And (clsSettings.CurrentApplicationMode <> ApplicationMode.Uninitialized And clsSettings.CurrentApplicationMode <> ApplicationMode.SingleUserSilent) Then
+            If (origAppMode = ApplicationMode.SingleUser Or origAppMode = ApplicationMode.SingleUserSilent) And (clsSettings.CurrentApplicationMode <> ApplicationMode.SingleUser And clsSettings.CurrentApplicationMode <> ApplicationMode.SingleUserSilent) Then
                 IO.File.Copy(clsSettings.SettingsFileLocationDesktopMode, clsSettings.SettingsFileLocation, True)
                 IO.File.Copy(IO.Path.Combine(clsSettings.LocalMachineSettingsFolder, "configureddevices.xml"), IO.Path.Combine(clsSettings.SettingsFolder, "configureddevices.xml"), True)
                 CopyDirectory(IO.Path.Combine(clsSettings.LocalMachineSettingsFolder, "Predefined Formats"), IO.Path.Combine(clsSettings.SettingsFolder, "Predefined Formats"))
