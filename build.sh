@@ -3,8 +3,14 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+gcc -shared -fPIC -O2 -o stubs/user32/libuser32.so stubs/user32/user32.c
 for p in 002_VeldaNo/src/VeldaNo.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
+done
+# The keyboard's stand-in and the dllmap that points the wedge's user32 calls at it go next to
+# each ExcellaWedge.exe.
+for d in 001_ExcellaWedge/src/bin/Debug/net48 tests/bin/Debug/net48; do
+  if [ -f "$d/ExcellaWedge.exe" ]; then cp stubs/user32/libuser32.so stubs/user32/ExcellaWedge.exe.config "$d"; fi
 done
 [ "${1:-}" = "--no-test" ] && exit 0
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
