@@ -120,6 +120,10 @@ Public MustInherit Class Device
         Return New UsbDevice(strDeviceName)
     End Function
 
+    Public Shared Function CreateEthernetDevice(ByVal uriAddress As Uri) As Device
+        Return New EthernetDevice(uriAddress)
+    End Function
+
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not m_blnDisposed Then
             If disposing AndAlso m_blnIsOpen Then CloseDevice()
