@@ -4,7 +4,8 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 gcc -shared -fPIC -O2 -o stubs/user32/libuser32.so stubs/user32/user32.c
-for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj tests/Tests.vbproj; do
+for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 001_ExcellaWedge/src/ExcellaWedge.vbproj \
+         003_ExcellaCmd/src/ExcellaCmd.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
 done
 # The keyboard's stand-in and the dllmap that points the wedge's user32 calls at it go next to
