@@ -3,7 +3,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj tests/Tests.vbproj; do
+for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 002_VeldaNo/example/VeldaNoExample.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
 done
 [ "${1:-}" = "--no-test" ] && exit 0

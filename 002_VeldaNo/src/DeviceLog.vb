@@ -5,7 +5,7 @@ Public Class DeviceLog
 
     Public Shared Sub EnableDeviceLogFile()
         If m_dlfFileLog Is Nothing Then
-            m_dlfFileLog = New DeviceLogFile("C:\Temp\Excella Driver Logs\")
+            m_dlfFileLog = New DeviceLogFile(IO.Path.Combine(IO.Path.GetTempPath, "Excella Driver Logs"))
             DeviceLog.AddListener(m_dlfFileLog)
         End If
     End Sub

@@ -46,9 +46,13 @@ Public Class frmDebug
         Dim lde As LogDisplayEntry = Nothing
 
         If TypeOf libItem Is LogItemDataSent Then
+            lde = New LogDisplayEntry(CType(libItem, LogItemDataSent))
         ElseIf TypeOf libItem Is LogItemDataReceived Then
+            lde = New LogDisplayEntry(CType(libItem, LogItemDataReceived))
         ElseIf TypeOf libItem Is LogItemTimeout Then
+            lde = New LogDisplayEntry(CType(libItem, LogItemTimeout))
         ElseIf TypeOf libItem Is LogItemIoctl Then
+            lde = New LogDisplayEntry(CType(libItem, LogItemIoctl))
         ElseIf TypeOf libItem Is LogItemDebug Then
             lde = New LogDisplayEntry(CType(libItem, LogItemDebug))
         End If
