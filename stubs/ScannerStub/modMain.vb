@@ -49,7 +49,7 @@ Module modMain
         Dim lstThreads As New List(Of Thread)
         If dicOptions.ContainsKey("--http") Then
             Dim hlListener As New HttpListener
-            hlListener.Prefixes.Add(dicOptions("--http"))
+            hlListener.Prefixes.Add(dicOptions("--http").TrimEnd("/"c) & "/")
             hlListener.Start()
             lstThreads.Add(New Thread(Sub() ServeHttp(hlListener)))
         End If
@@ -91,11 +91,13 @@ Module modMain
             If abytReply Is Nothing Then abytReply = New Byte() {}
             hlcContext.Response.ContentLength64 = abytReply.Length
             hlcContext.Response.OutputStream.Write(abytReply, 0, abytReply.Length)
-        Catch ex As KeyNotFoundException
-            hlcContext.Response.StatusCode = 404
         Catch ex As Exception
+            ' Also a client that gave up before the reply; an unknown image is 404.
             Console.WriteLine("HTTP " & strCommand & ": " & ex.Message)
-            hlcContext.Response.StatusCode = 500
+            Try
+                hlcContext.Response.StatusCode = If(TypeOf ex Is KeyNotFoundException, 404, 500)
+            Catch
+            End Try
         End Try
         Try
             hlcContext.Response.Close()
@@ -129,7 +131,9 @@ Module modMain
                 Dim abytReply As Byte()
                 Try
                     abytReply = m_ssScanner.Handle(strCommand, abytBody)
-                Catch ex As KeyNotFoundException
+                Catch ex As Exception
+                    ' An unknown image gets no reply.
+                    Console.WriteLine("USB " & strCommand & ": " & ex.Message)
                     abytReply = Nothing
                 End Try
                 Try
