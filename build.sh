@@ -3,8 +3,14 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# The USB stand-in: Windows' kernel32 and the scanner's driver, for VeldaNo's P/Invokes.
+gcc -shared -fPIC -pthread -O2 -Wall -o stubs/kernel32/kernel32.so stubs/kernel32/kernel32.c
 for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 002_VeldaNo/example/VeldaNoExample.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
+done
+# Mono reaches the USB stand-in through a dllmap beside each VeldaNo.dll built.
+find . -path '*/bin/*' -name VeldaNo.dll | while read -r f; do
+  printf '<configuration>\n  <dllmap dll="kernel32.dll" target="%s"/>\n</configuration>\n' "$PWD/stubs/kernel32/kernel32.so" > "$f.config"
 done
 [ "${1:-}" = "--no-test" ] && exit 0
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"

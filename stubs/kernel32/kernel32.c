@@ -373,7 +373,8 @@ BOOL ReadFile(intptr_t file, unsigned char *buffer, DWORD size, DWORD *read, OVE
             error = ERROR_IO_PENDING;
         } else {
             ov->Internal = 0;
-            ov->InternalHigh = *read = op->count;
+            ov->InternalHigh = op->count;
+            if (read != NULL) *read = op->count;
         }
     }
     pthread_mutex_unlock(&g_lock);
@@ -411,7 +412,8 @@ BOOL WriteFile(intptr_t file, const unsigned char *buffer, DWORD size, DWORD *wr
     if (op->pending) complete(op, error ? 0 : size, error);
     if (!op->error) {
         ov->Internal = 0;
-        ov->InternalHigh = *written = op->count;
+        ov->InternalHigh = op->count;
+        if (written != NULL) *written = op->count;
     }
     error = op->error;
     release(d);
@@ -447,7 +449,8 @@ BOOL DeviceIoControl(intptr_t device, DWORD code, void *in, DWORD in_size, unsig
         }
         complete(op, count, error);
         ov->Internal = 0;
-        ov->InternalHigh = *returned = count;
+        ov->InternalHigh = count;
+        if (returned != NULL) *returned = count;
     }
     pthread_mutex_unlock(&g_lock);
     return error ? fail(error) : 1;

@@ -1,0 +1,133 @@
+Imports System.IO
+Imports System.Diagnostics
+Imports VeldaNo
+
+''' <summary>
+''' Starts the scanner's stand-in (stubs/ScannerStub) with its USB way in on a free local port and
+''' points the USB stand-in (stubs/kernel32) at it through EXCELLA_USB_STUB.
+''' </summary>
+Public Class UsbScannerFixture
+    Implements IDisposable
+
+    Public Const SERIAL As String = "USB00042"
+    Public ReadOnly DropFolder As String = Path.Combine(Path.GetTempPath(), "usbdrop" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly m_pScanner As Process
+
+    Public Sub New()
+        Dim intPort As Integer = ScannerStandIn.FreePort()
+        Dim strExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/ScannerStub/bin/Debug/net48/ScannerStub.exe"))
+        Dim psiStart As New ProcessStartInfo("mono", String.Format("""{0}"" --drop ""{1}"" --usb-port {2} --serial {3}", strExe, DropFolder, intPort, SERIAL))
+        psiStart.UseShellExecute = False
+        psiStart.RedirectStandardOutput = True
+        Dim mreReady As New Threading.ManualResetEvent(False)
+        m_pScanner = Process.Start(psiStart)
+        AddHandler m_pScanner.OutputDataReceived, Sub(sender, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("Scanner stand-in ready") Then mreReady.Set()
+        m_pScanner.BeginOutputReadLine()
+        If Not mreReady.WaitOne(30000) Then Throw New TimeoutException("The scanner stand-in did not start.")
+        Environment.SetEnvironmentVariable("EXCELLA_USB_STUB", "127.0.0.1:" & intPort)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("EXCELLA_USB_STUB", Nothing)
+        m_pScanner.Kill()
+        m_pScanner.WaitForExit()
+        Directory.Delete(DropFolder, True)
+    End Sub
+End Class
+
+''' <summary>
+''' UsbDevice as the wedge uses it, through NativeIO, the USB stand-in and the scanner's stand-in.
+''' </summary>
+Public Class UsbDeviceTests
+    Implements IClassFixture(Of UsbScannerFixture)
+
+    Private Const DRIVER_TIMEOUT As Integer = 500
+    Private ReadOnly m_usfScanner As UsbScannerFixture
+
+    Public Sub New(ByVal usfScanner As UsbScannerFixture)
+        m_usfScanner = usfScanner
+    End Sub
+
+    Private Function OpenFirstDevice() As UsbDevice
+        Dim d As UsbDevice = CType(Device.CreateUsbDevice(Device.EnumerateUsbDevices()(0)), UsbDevice)
+        d.DriverTimeout = DRIVER_TIMEOUT
+        d.OpenDevice()
+        Return d
+    End Function
+
+    Private Function ScanCheque(ByVal d As Device, ByVal strName As String, ByVal strMicr As String) As ProcessResult
+        File.WriteAllText(Path.Combine(m_usfScanner.DropFolder, strName & ".chq"), strMicr & vbLf)
+        Return d.ProcessDocument(DocumentProcess.GrayCheckBitmapFront)
+    End Function
+
+    <Fact>
+    Public Sub OpenReadsSerialAndStatusThroughThePackets()
+        Using d As Device = OpenFirstDevice()
+            Assert.True(d.IsOpen)
+            Assert.Equal(UsbScannerFixture.SERIAL, d.DeviceSerial)
+            Assert.Equal(FeederState.Empty, d.ReadDeviceStatus().AutoFeeder)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScanWithNothingWaitingAnswersNonZeroReturnCode()
+        Using d As Device = OpenFirstDevice()
+            Assert.NotEqual(0UI, d.ProcessDocument(DocumentProcess.GrayCheckBitmapFront).CommandStatus.ReturnCode)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CommandWithoutReplyTimesOut()
+        Using d As Device = OpenFirstDevice()
+            Dim swWait As Stopwatch = Stopwatch.StartNew
+            Assert.Throws(Of TimeoutException)(Function() d.SendCommand("DeviceReset"))
+            Assert.InRange(swWait.ElapsedMilliseconds, DRIVER_TIMEOUT, DRIVER_TIMEOUT * 4)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BmpImageIsTrimmedToItsHeaderSize()
+        Using d As Device = OpenFirstDevice()
+            Dim prResult As ProcessResult = ScanCheque(d, "bmp", "U123456U T021000021T")
+            Assert.Equal("U123456U T021000021T", prResult.DocInfo.MICRRaw)
+
+            Dim abytImage As Byte() = d.DownloadImage(0, prResult)
+            Assert.Equal(CInt(prResult.ImagesInfo.Images(0).ImageSize), abytImage.Length)
+            Assert.Equal(BitConverter.ToInt32(abytImage, 2), abytImage.Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImageDownloadRetriesEachTimeoutThenFails()
+        Using d As UsbDevice = OpenFirstDevice()
+            Dim prResult As ProcessResult = ScanCheque(d, "retry", "U1U")
+            prResult.ImagesInfo.Images(0).ImageURL = "/image/none.bmp"
+            d.ImageDownloadRetry = 3
+
+            Dim swWait As Stopwatch = Stopwatch.StartNew
+            Assert.Throws(Of ExcellaException)(Function() d.DownloadImage(0, prResult))
+            Assert.InRange(swWait.ElapsedMilliseconds, 3 * DRIVER_TIMEOUT, 4 * DRIVER_TIMEOUT)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExpressImageBringsTheNextChequesResult()
+        Using d As Device = OpenFirstDevice()
+            d.SetExpressMode(True)
+        End Using
+        Try
+            Using d As Device = OpenFirstDevice()
+                Assert.True(d.ExpressModeEnabled)
+                File.WriteAllText(Path.Combine(m_usfScanner.DropFolder, "express2.chq"), "U2U" & vbLf)
+                Dim prResult As ProcessResult = ScanCheque(d, "express1", "U1U")
+
+                Dim eiImage As ExpressImage = d.DownloadImageExpress(prResult)
+                Assert.Equal("U2U", eiImage.ProcessResult.DocInfo.MICRRaw)
+            End Using
+        Finally
+            Using d As Device = OpenFirstDevice()
+                d.SetExpressMode(False)
+            End Using
+        End Try
+    End Sub
+End Class
