@@ -144,10 +144,9 @@ Partial Friend Class frmSettings
             If modGeneral.Settings.ChequeOutputFormatFile.Equals("Format.imagesafe") Then
                 'If the defined Format file is the default file i.e. Format.imagesafe, then no need for any selection
                 Me.cboPredefinedFormats.SelectedIndex = 0
-            ElseIf modGeneral.Settings.ChequeOutputFormatFile.Equals("indue-lynx.imagesafe") Then
+            ElseIf modGeneral.Settings.ChequeOutputFormatFile.ToLower().Equals("indue-lynx.imagesafe") Then
                 ' Setting Text picks the item with the same text, so this string must match the
-                ' one added for indue-lynx above. The file name test here is case-sensitive, while
-                ' the test in the loop uses ToLower.
+                ' one added for indue-lynx above. Like the test in the loop, this one uses ToLower.
                 Me.cboPredefinedFormats.Text = "INDUE/LYNX"
             Else
                 'If its some other XML file, first remove the extension name (.imagesafe) and then select the

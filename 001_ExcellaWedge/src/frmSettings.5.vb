@@ -261,6 +261,60 @@ Partial Friend Class frmSettings
         Return booResult
     End Function
 
+    Private Sub btnAddDelimeter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddDelimeter.Click
+        If ValidateDelimeterInput() Then
+            AddFormatTag("<" & clsGeneral.ConvertToInteger(txtDelimeter.Text.Trim) & ">")
+        End If
+    End Sub
+
+    Private Sub btnRemoveDelimeter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemoveDelimeter.Click
+        If ValidateDelimeterInput() Then
+            RemoveFormatTag("<" & clsGeneral.ConvertToInteger(txtDelimeter.Text.Trim) & ">")
+        End If
+    End Sub
+
+    Private Sub btnAscii_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAscii.Click
+        ShowAsciiTable(0, 127)
+    End Sub
+
+    Private Sub btnExtendedAscii_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExtendedAscii.Click
+        ShowAsciiTable(128, 255)
+    End Sub
+
+    ''' <summary>
+    ''' Lists the codes intFrom to intTo, each with the character the program types for it
+    ''' (Chr(n)), in a plain window that stays open beside the settings. Codes with no visible
+    ''' character show their name.
+    ''' </summary>
+    Private Sub ShowAsciiTable(ByVal intFrom As Integer, ByVal intTo As Integer)
+        Dim strNames() As String = {"NUL", "SOH", "STX", "ETX", "EOT", "ENQ", "ACK", "BEL", "BS", "TAB", "LF", "VT", "FF", "CR", "SO", "SI", _
+                                    "DLE", "DC1", "DC2", "DC3", "DC4", "NAK", "SYN", "ETB", "CAN", "EM", "SUB", "ESC", "FS", "GS", "RS", "US", "SPACE"}
+        Dim sbTable As New System.Text.StringBuilder
+        Dim frmTable As New Form
+        Dim txtTable As New TextBox
+
+        For intCode As Integer = intFrom To intTo
+            If intCode < strNames.Length Then
+                sbTable.AppendLine(intCode & vbTab & strNames(intCode))
+            ElseIf intCode = 127 Then
+                sbTable.AppendLine(intCode & vbTab & "DEL")
+            Else
+                sbTable.AppendLine(intCode & vbTab & Chr(intCode))
+            End If
+        Next
+
+        txtTable.Multiline = True
+        txtTable.ReadOnly = True
+        txtTable.ScrollBars = ScrollBars.Vertical
+        txtTable.Dock = DockStyle.Fill
+        txtTable.Font = New Font(FontFamily.GenericMonospace, 10)
+        txtTable.Text = sbTable.ToString
+        frmTable.Controls.Add(txtTable)
+        frmTable.Text = "ASCII Table " & intFrom & " - " & intTo
+        frmTable.Size = New Size(220, 480)
+        frmTable.Show(Me)
+    End Sub
+
     ''' <summary>
     ''' Only the options whose checkbox is on are checked. Unchecked options need no check because
     ''' SaveFormatToArrList writes fixed defaults for them. All problems go into one message, except
@@ -987,6 +1041,107 @@ Partial Friend Class frmSettings
             txtOutput.Text = g_strFinalFormat
             lblResult.Text = ""
         End If
+    End Sub
+
+    Private Sub btnAddCR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddCR.Click
+        AddFormatTag("<13>")
+    End Sub
+
+    Private Sub btnAddCRLF_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddCRLF.Click
+        AddFormatTag("<13><10>")
+    End Sub
+
+    Private Sub btnAddSpace_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddSpace.Click
+        AddFormatTag("<32>")
+    End Sub
+
+    ''' <summary>
+    ''' Adds strTag as btnAddTAB_Click adds &lt;9&gt;: to the final format while the final
+    ''' prefix/suffix group is visible, otherwise to the format of the field being edited.
+    ''' </summary>
+    Private Sub AddFormatTag(ByVal strTag As String)
+        Dim strTmp As String = ""
+
+        If grpFinalPreSuf.Visible Then
+            If radPrefixFinal.Checked Then
+                g_strFinalFormat = strTag + g_strFinalFormat
+            Else
+                g_strFinalFormat = g_strFinalFormat + strTag
+            End If
+        ElseIf chkChequeNoEdit.Checked Then
+            strTmp = g_strChequeNoFormat
+            g_strChequeNoFormat = IIf(radPrefixChqNo.Checked, strTag + g_strChequeNoFormat, g_strChequeNoFormat + strTag)
+            txtChequeNoFormat.Text = g_strChequeNoFormat
+            g_strFinalFormat = g_strFinalFormat.Replace(strTmp, g_strChequeNoFormat)
+        ElseIf chkBSBEdit.Checked Then
+            strTmp = g_strBSBFormat
+            g_strBSBFormat = IIf(radPrefixBSB.Checked, strTag + g_strBSBFormat, g_strBSBFormat + strTag)
+            txtBSBFormat.Text = g_strBSBFormat
+            g_strFinalFormat = g_strFinalFormat.Replace(strTmp, g_strBSBFormat)
+        ElseIf chkAccNoEdit.Checked Then
+            strTmp = g_strAccNoFormat
+            g_strAccNoFormat = IIf(radPrefixAccNo.Checked, strTag + g_strAccNoFormat, g_strAccNoFormat + strTag)
+            txtAccountNoFormat.Text = g_strAccNoFormat
+            g_strFinalFormat = g_strFinalFormat.Replace(strTmp, g_strAccNoFormat)
+        ElseIf chkValueEdit.Checked Then
+            strTmp = g_strValueFormat
+            g_strValueFormat = IIf(radPrefixValue.Checked, strTag + g_strValueFormat, g_strValueFormat + strTag)
+            txtValueFormat.Text = g_strValueFormat
+            g_strFinalFormat = g_strFinalFormat.Replace(strTmp, g_strValueFormat)
+        End If
+
+        txtOutput.Text = g_strFinalFormat
+        lblResult.Text = ""
+    End Sub
+
+    Private Sub btnUpChqNo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpChqNo.Click
+        MoveFieldFormat(g_strChequeNoFormat, -1)
+    End Sub
+
+    Private Sub btnDownChqNo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownChqNo.Click
+        MoveFieldFormat(g_strChequeNoFormat, 1)
+    End Sub
+
+    Private Sub btnUpBSB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpBSB.Click
+        MoveFieldFormat(g_strBSBFormat, -1)
+    End Sub
+
+    Private Sub btnDownBSB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownBSB.Click
+        MoveFieldFormat(g_strBSBFormat, 1)
+    End Sub
+
+    Private Sub btnUpAccNo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpAccNo.Click
+        MoveFieldFormat(g_strAccNoFormat, -1)
+    End Sub
+
+    Private Sub btnDownAccNo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownAccNo.Click
+        MoveFieldFormat(g_strAccNoFormat, 1)
+    End Sub
+
+    Private Sub btnUpValue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpValue.Click
+        MoveFieldFormat(g_strValueFormat, -1)
+    End Sub
+
+    Private Sub btnDownValue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownValue.Click
+        MoveFieldFormat(g_strValueFormat, 1)
+    End Sub
+
+    ''' <summary>
+    ''' Swaps the field's group with its neighbour in the final format, one place left (-1) or
+    ''' right (1). Groups are separated by single spaces; at either end nothing moves.
+    ''' </summary>
+    Private Sub MoveFieldFormat(ByVal strFieldFormat As String, ByVal intStep As Integer)
+        Dim strGroups() As String = g_strFinalFormat.Split(" "c)
+        Dim intIndex As Integer = Array.IndexOf(strGroups, strFieldFormat)
+
+        If intIndex > -1 AndAlso intIndex + intStep >= 0 AndAlso intIndex + intStep < strGroups.Length Then
+            strGroups(intIndex) = strGroups(intIndex + intStep)
+            strGroups(intIndex + intStep) = strFieldFormat
+            g_strFinalFormat = String.Join(" ", strGroups)
+        End If
+
+        txtOutput.Text = g_strFinalFormat
+        lblResult.Text = ""
     End Sub
 #End Region
 

@@ -13,6 +13,101 @@ Partial Friend Class frmSettings
 
 #Region "Cheque Number Format"
 
+    Private Sub chkCheqNo_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkCheqNo.CheckedChanged
+
+        If chkCheqNo.Checked = True Then
+            chkChequeNoEdit.Enabled = True
+            ' As for the account number, the token is only added once the form has loaded, or
+            ' when it was in the final format before.
+            If (m_intCheqNoIndexInFormatString <> -1) Or m_blnLoadFinished = True Then
+
+                If clsGlobal.g_strChequeNoFormat.Length = 0 Then
+                    clsGlobal.g_strChequeNoFormat = "<CHEQNO>"
+                End If
+                If clsGlobal.g_strFinalFormat.IndexOf(clsGlobal.g_strChequeNoFormat) = -1 Then
+                    clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Insert(clsGlobal.g_strFinalFormat.Length, " " & clsGlobal.g_strChequeNoFormat)
+                    clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Trim
+                    Me.txtOutput.Text = clsGlobal.g_strFinalFormat
+
+                    m_intCheqNoIndexInFormatString = 0 ' Indicates Cheque Number is added in final format string
+
+                End If
+            End If
+        Else
+            chkChequeNoEdit.Enabled = False
+            chkChequeNoEdit.Checked = False
+
+            If clsGlobal.g_strChequeNoFormat.Length = 0 Then ' No Cheque Number format in the user defined output structure
+                Exit Sub
+            End If
+            m_intCheqNoIndexInFormatString = clsGlobal.g_strFinalFormat.IndexOf(clsGlobal.g_strChequeNoFormat)
+            If m_intCheqNoIndexInFormatString > -1 Then
+                ' The separator after the token goes only when the token is not last.
+                If m_intCheqNoIndexInFormatString + clsGlobal.g_strChequeNoFormat.Length >= clsGlobal.g_strFinalFormat.Length Then
+                    clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intCheqNoIndexInFormatString, clsGlobal.g_strChequeNoFormat.Length)
+                Else
+                    clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intCheqNoIndexInFormatString, clsGlobal.g_strChequeNoFormat.Length + 1)
+                End If
+                clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Trim
+                Me.txtOutput.Text = clsGlobal.g_strFinalFormat
+                clsGlobal.g_strChequeNoFormat = ""
+
+            End If
+
+        End If
+
+        Me.lblResult.Text = ""
+
+        PopulateSeparatedFormats()
+
+    End Sub
+
+    Private Sub chkBSB_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkBSB.CheckedChanged
+
+        If chkBSB.Checked = True Then
+            chkBSBEdit.Enabled = True
+            If (m_intBSBIndexInFormatString <> -1) Or m_blnLoadFinished = True Then
+
+                If clsGlobal.g_strBSBFormat.Length = 0 Then
+                    clsGlobal.g_strBSBFormat = "<BSB>"
+                End If
+                If clsGlobal.g_strFinalFormat.IndexOf(clsGlobal.g_strBSBFormat) = -1 Then
+                    clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Insert(clsGlobal.g_strFinalFormat.Length, " " & clsGlobal.g_strBSBFormat)
+                    clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Trim
+                    Me.txtOutput.Text = clsGlobal.g_strFinalFormat
+
+                    m_intBSBIndexInFormatString = 0 ' Indicates BSB is added in final format string
+
+                End If
+            End If
+        Else
+            chkBSBEdit.Enabled = False
+            chkBSBEdit.Checked = False
+
+            If clsGlobal.g_strBSBFormat.Length = 0 Then ' No BSB format in the user defined output structure
+                Exit Sub
+            End If
+            m_intBSBIndexInFormatString = clsGlobal.g_strFinalFormat.IndexOf(clsGlobal.g_strBSBFormat)
+            If m_intBSBIndexInFormatString > -1 Then
+                If m_intBSBIndexInFormatString + clsGlobal.g_strBSBFormat.Length >= clsGlobal.g_strFinalFormat.Length Then
+                    clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intBSBIndexInFormatString, clsGlobal.g_strBSBFormat.Length)
+                Else
+                    clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intBSBIndexInFormatString, clsGlobal.g_strBSBFormat.Length + 1)
+                End If
+                clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Trim
+                Me.txtOutput.Text = clsGlobal.g_strFinalFormat
+                clsGlobal.g_strBSBFormat = ""
+
+            End If
+
+        End If
+
+        Me.lblResult.Text = ""
+
+        PopulateSeparatedFormats()
+
+    End Sub
+
     Private Sub chkAccNo_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAccNo.CheckedChanged
 
         If chkAccNo.Checked = True Then
@@ -618,15 +713,15 @@ Partial Friend Class frmSettings
 
         Try
             If grpFinalPreSuf.Visible = True Then
-                intIndex = clsGlobal.g_strFinalFormat.IndexOf("Everything in the MICR line")
-                ' When the MICR text is not in the final format, nothing changes. The Exit Sub
+                intIndex = clsGlobal.g_strFinalFormat.IndexOf("<everything>")
+                ' When <everything> is not in the final format, nothing changes. The Exit Sub
                 ' below also leaves lblResult as it was.
                 If intIndex > -1 Then
                     strPreFormat = clsGlobal.g_strFinalFormat.Substring(0, intIndex)
-                    ' 27 is the length of "Everything in the MICR line", so strPostFormat starts
+                    ' 12 is the length of "<everything>", so strPostFormat starts
                     ' right after that text. If that text changes, this number must change with
                     ' it.
-                    strPostFormat = clsGlobal.g_strFinalFormat.Substring(intIndex + 27)
+                    strPostFormat = clsGlobal.g_strFinalFormat.Substring(intIndex + 12)
 
                     If radPrefixFinal.Checked = True Then
                         ' Each click removes only the first "<2>" on the chosen side of the MICR
@@ -645,7 +740,7 @@ Partial Friend Class frmSettings
 
                     strTempFormat = clsGlobal.g_strFinalFormat
                     clsGlobal.g_strFinalFormat = ""
-                    clsGlobal.g_strFinalFormat = strPreFormat + "Everything in the MICR line" + strPostFormat
+                    clsGlobal.g_strFinalFormat = strPreFormat + "<everything>" + strPostFormat
                     Me.txtOutput.Text = clsGlobal.g_strFinalFormat
                 End If
                 Exit Sub
@@ -765,6 +860,101 @@ Partial Friend Class frmSettings
         End Try
 
     End Sub
+
+    Private Sub btnRemoveTAB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveTAB.Click
+        RemoveFormatTag("<9>")
+    End Sub
+
+    Private Sub btnRemoveCR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveCR.Click
+        RemoveFormatTag("<13>")
+    End Sub
+
+    Private Sub btnRemoveCRLF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveCRLF.Click
+        RemoveFormatTag("<13><10>")
+    End Sub
+
+    Private Sub btnRemoveSpace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveSpace.Click
+        RemoveFormatTag("<32>")
+    End Sub
+
+    ''' <summary>
+    ''' Removes one strTag as btnRemoveSTX_Click removes "&lt;2&gt;": in the final format beside
+    ''' &lt;everything&gt; while the final prefix/suffix group is visible, otherwise beside the
+    ''' token of the field being edited, on the side that its Prefix/Suffix option names.
+    ''' </summary>
+    Private Sub RemoveFormatTag(ByVal strTag As String)
+        Dim strTempFormat As String = ""
+
+        Try
+            If grpFinalPreSuf.Visible = True Then
+                clsGlobal.g_strFinalFormat = RemoveTagBesideToken(clsGlobal.g_strFinalFormat, "<everything>", strTag, radPrefixFinal.Checked)
+                Me.txtOutput.Text = clsGlobal.g_strFinalFormat
+                Exit Sub
+            End If
+
+            If chkChequeNoEdit.Checked = True Then
+                strTempFormat = clsGlobal.g_strChequeNoFormat
+                clsGlobal.g_strChequeNoFormat = RemoveTagBesideToken(clsGlobal.g_strChequeNoFormat, "<CHEQNO>", strTag, radPrefixChqNo.Checked)
+                Me.txtChequeNoFormat.Text = clsGlobal.g_strChequeNoFormat
+                clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Replace(strTempFormat, clsGlobal.g_strChequeNoFormat)
+            ElseIf chkBSBEdit.Checked = True Then
+                strTempFormat = clsGlobal.g_strBSBFormat
+                clsGlobal.g_strBSBFormat = RemoveTagBesideToken(clsGlobal.g_strBSBFormat, "<BSB>", strTag, radPrefixBSB.Checked)
+                Me.txtBSBFormat.Text = clsGlobal.g_strBSBFormat
+                clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Replace(strTempFormat, clsGlobal.g_strBSBFormat)
+            ElseIf chkAccNoEdit.Checked = True Then
+                strTempFormat = clsGlobal.g_strAccNoFormat
+                clsGlobal.g_strAccNoFormat = RemoveTagBesideToken(clsGlobal.g_strAccNoFormat, "<ACCNO>", strTag, radPrefixAccNo.Checked)
+                Me.txtAccountNoFormat.Text = clsGlobal.g_strAccNoFormat
+                clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Replace(strTempFormat, clsGlobal.g_strAccNoFormat)
+            ElseIf chkValueEdit.Checked = True Then
+                strTempFormat = clsGlobal.g_strValueFormat
+                clsGlobal.g_strValueFormat = RemoveTagBesideToken(clsGlobal.g_strValueFormat, "<VALUE>", strTag, radPrefixValue.Checked)
+                Me.txtValueFormat.Text = clsGlobal.g_strValueFormat
+                clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Replace(strTempFormat, clsGlobal.g_strValueFormat)
+            End If
+
+            txtOutput.Text = clsGlobal.g_strFinalFormat
+            Me.lblResult.Text = ""
+        Catch expError As Exception
+            Log.WriteException("RemoveTag", expError)
+
+            Me.lblResult.Text = ""
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Removes the first strTag before strToken (blnBefore) or after it. A "&lt;13&gt;" that
+    ''' starts a "&lt;13&gt;&lt;10&gt;" is passed over, so removing a CR leaves CRLFs whole. The
+    ''' format comes back unchanged when strToken is not in it.
+    ''' </summary>
+    Private Function RemoveTagBesideToken(ByVal strFormat As String, ByVal strToken As String, ByVal strTag As String, ByVal blnBefore As Boolean) As String
+        Dim intIndex As Integer = strFormat.IndexOf(strToken)
+        Dim strSide As String
+        Dim intTagIndex As Integer
+
+        If intIndex = -1 Then Return strFormat
+
+        If blnBefore Then
+            strSide = strFormat.Substring(0, intIndex)
+        Else
+            strSide = strFormat.Substring(intIndex + strToken.Length)
+        End If
+
+        intTagIndex = strSide.IndexOf(strTag)
+        While intTagIndex > -1 AndAlso strTag = "<13>" AndAlso strSide.Substring(intTagIndex + strTag.Length).StartsWith("<10>")
+            intTagIndex = strSide.IndexOf(strTag, intTagIndex + strTag.Length)
+        End While
+        If intTagIndex > -1 Then
+            strSide = strSide.Remove(intTagIndex, strTag.Length)
+        End If
+
+        If blnBefore Then
+            Return strSide + strFormat.Substring(intIndex)
+        Else
+            Return strFormat.Substring(0, intIndex + strToken.Length) + strSide
+        End If
+    End Function
 
 #End Region
 

@@ -31,14 +31,14 @@ Partial Friend Class frmSettings
 			'	So, replacements made for formatted string will be reverted in updated place string
 			If grpFinalPreSuf.Visible Then
 				'Remove ETX from final format
-				iIndex = g_strFinalFormat.IndexOf("Everything in the MICR line")
+				iIndex = g_strFinalFormat.IndexOf("<everything>")
 				' If the field text is missing, the format is left unchanged and the displays are
 				' not rewritten.
 				If iIndex > -1 Then
 					strLeft = g_strFinalFormat.Substring(0, iIndex)
-					' 27 is the length of "Everything in the MICR line", so strRight starts right
+					' 12 is the length of "<everything>", so strRight starts right
 					' after the field text.
-					strRight = g_strFinalFormat.Substring(iIndex + 27)
+					strRight = g_strFinalFormat.Substring(iIndex + 12)
 					If radPrefixFinal.Checked Then
 						intPos = strLeft.IndexOf("<3>")
 						If intPos > -1 Then
@@ -57,7 +57,7 @@ Partial Friend Class frmSettings
 					'save current final format to strOutput
 					strOutput = g_strFinalFormat
 					g_strFinalFormat = ""
-					g_strFinalFormat = strLeft & "Everything in the MICR line" & strRight
+					g_strFinalFormat = strLeft & "<everything>" & strRight
 					txtOutput.Text = g_strFinalFormat
 				End If
 			Else
@@ -285,6 +285,51 @@ Partial Friend Class frmSettings
 
 	Private Sub tcSettings_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tcSettings.SelectedIndexChanged
 		lblResult.Text = ""
+	End Sub
+
+	''' <summary>
+	''' Saves the settings of the tab that is shown, through that tab's own Save methods, which
+	''' report in lblResult.
+	''' </summary>
+	Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
+		If tcSettings.SelectedTab Is tpConnection Then
+			SaveConnectionSettings()
+		ElseIf tcSettings.SelectedTab Is tpScanning Then
+			SaveScanningSettings()
+		ElseIf tcSettings.SelectedTab Is tpChequeSettings Then
+			' The field settings shown are validated and stored before the format file is written.
+			If ValidateFormatSettingInput() AndAlso ValidateChequeImageSettings() Then
+				ClearFormatValues()
+				If SaveFormatToArrList() AndAlso SaveFormatToFile() Then
+					SaveChequeImageSettings()
+					lblResult.Text = "Saved successfully"
+				Else
+					lblResult.Text = "Error. Format not saved."
+				End If
+			End If
+		ElseIf tcSettings.SelectedTab Is tpChequePrinting Then
+			SaveChequePrintingSettings()
+		ElseIf tcSettings.SelectedTab Is tpMsrSettings Then
+			If SaveMSRFormatToObject() AndAlso SaveMSRFormatToFile() Then
+				Settings.MsrEnableDuplicateDetection = chkMsrEnableDuplicateDetection.Checked
+				Settings.SaveSettings()
+				lblResult.Text = "Saved successfully"
+			Else
+				lblResult.Text = "Error. MSR format not saved."
+			End If
+		ElseIf tcSettings.SelectedTab Is tpIDCard Then
+			SaveIDCardSettings()
+		ElseIf tcSettings.SelectedTab Is tpTimingSettings Then
+			SaveTimingSettings()
+		ElseIf tcSettings.SelectedTab Is tpOther Then
+			SaveOtherSettings()
+		ElseIf tcSettings.SelectedTab Is tpSecuritySettings Then
+			SaveSecuritySettings()
+		ElseIf tcSettings.SelectedTab Is tpAppModeSettings Then
+			SaveAppModeSettings()
+		ElseIf tcSettings.SelectedTab Is tpAifSettings Then
+			SaveAifSettings()
+		End If
 	End Sub
 
 	Private Sub LoadConnectionSettings()
