@@ -68,7 +68,8 @@ Public Class ExcellaWedgeAPI
     Private Delegate Sub DoExitWedgeDelegate()
     Private Sub DoExitWedge()
 
-        g_objMain.Close()
+        ' As the Exit menu does, so that frmMain_FormClosing shuts down rather than hiding to the tray.
+        g_objMain.mnuExit_Click(Nothing, Nothing)
 
     End Sub
 
@@ -135,8 +136,8 @@ Public Class ExcellaWedgeAPI
     Private Delegate Sub DoApplyDeviceLicenceDelegate(strSerialNumber As String, strLicenceKey As String)
     Private Sub DoApplyDeviceLicence(strSerialNumber As String, strLicenceKey As String)
         Try
-            If ValidateEnterpriseKey(strLicenceKey) Then
-                Settings.LicenceKey = strLicenceKey
+            If ValidateKey(strSerialNumber, strLicenceKey) Then
+                Settings.RegisteredDevices.Add(strSerialNumber, clsRegistrationEntry.Register(strSerialNumber, strLicenceKey))
                 Settings.SaveSettings()
             End If
         Catch
