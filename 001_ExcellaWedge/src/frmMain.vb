@@ -23,6 +23,8 @@ Friend Class frmMain
 #Region "Form Events"
 
     Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        ' Under Mono each ShowInTaskbar change re-creates the window and raises Load again.
+        If m_pProcessor IsNot Nothing Then Return
 
         Try
             lblVersion.Text = "Version " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Build
@@ -51,8 +53,12 @@ Friend Class frmMain
                 niTrayIcon.Visible = True
             End If
 
-            Me.Visible = False
-            ShowInTaskbar = False
+            ' Queued, since under Mono Application.Run shows the window after Load has run, and
+            ' a ShowInTaskbar change re-creates the window, so it comes before the hiding.
+            BeginInvoke(New MethodInvoker(Sub()
+                                              ShowInTaskbar = False
+                                              Me.Visible = False
+                                          End Sub))
 
             clsGeneral.LoadMSRFormat(IO.Path.Combine(clsGlobal.g_strPredefinedMSRFormatPath, Settings.MsrOutputFormatFile))
 
@@ -162,11 +168,11 @@ Friend Class frmMain
         Dim wqEvent As WqlEventQuery
         Dim msScope As ManagementScope
 
-        msScope = New ManagementScope("root\CIMV2")
-        ' EnablePrivileges is set on the scope before any query runs through it.
-        msScope.Options.EnablePrivileges = True
-
         Try
+            msScope = New ManagementScope("root\CIMV2")
+            ' EnablePrivileges is set on the scope before any query runs through it.
+            msScope.Options.EnablePrivileges = True
+
             wqEvent = New WqlEventQuery
             'arguments: eventtype, withininterval, condition
             wqEvent.EventClassName = "__InstanceOperationEvent"

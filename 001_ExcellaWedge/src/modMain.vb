@@ -62,6 +62,14 @@ Module modMain
             'Initialize the logging
             LogListenerManager.InitializeLogging()
 
+            'Put the formats shipped with the program in the settings folder when they are missing
+            Try
+                CopyDirectory(Path.Combine(Application.StartupPath, "Predefined Formats"), g_strPredefinedFormatPath)
+                CopyDirectory(Path.Combine(Application.StartupPath, "Predefined MSR Formats"), g_strPredefinedMSRFormatPath)
+            Catch ex As Exception
+                Log.WriteException("MainCopyFormats", ex)
+            End Try
+
             'Initialize the external API
             If clsSettings.CurrentApplicationMode = ApplicationMode.SingleUser Or clsSettings.CurrentApplicationMode = ApplicationMode.SingleUserSilent Then
                 Try

@@ -1,0 +1,48 @@
+#!/usr/bin/env bash
+# Starts the wedge here as a person would run it: under Mono on an X display (Xvfb) with a system
+# tray (trayer) standing in for the notification area. Each piece runs in the background; its
+# process id goes to $RUN_DIR/NAME.pid and its output to $RUN_DIR/NAME.log.
+#   ./start.sh         starts every piece not yet running (build first with ./build.sh --no-test)
+#   ./start.sh stop    stops them, last started first
+# To add a piece, write a start_NAME function and put NAME in PIECES.
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+export DISPLAY="${EXCELLA_DISPLAY:-:42}"
+RUN_DIR="${RUN_DIR:-/tmp/excella}"
+export EXCELLA_TYPED_FILE="${EXCELLA_TYPED_FILE:-$RUN_DIR/typed.txt}"
+WEDGE_DIR="$PWD/001_ExcellaWedge/src/bin/Debug/net48"
+SETTINGS_DIR="/usr/share/Valtatia/Excella Wedge"
+PIECES="display tray wedge"
+mkdir -p "$RUN_DIR"
+
+running() { [ -f "$RUN_DIR/$1.pid" ] && kill -0 "$(cat "$RUN_DIR/$1.pid")" 2>/dev/null; }
+launch() { local name=$1; shift; "$@" >"$RUN_DIR/$name.log" 2>&1 & echo $! >"$RUN_DIR/$name.pid"; }
+
+start_display() {
+  xdpyinfo >/dev/null 2>&1 && return
+  launch display Xvfb "$DISPLAY" -screen 0 1024x768x24 -nolisten tcp
+  for _ in $(seq 50); do xdpyinfo >/dev/null 2>&1 && return; sleep 0.1; done
+}
+start_tray() { launch tray trayer --edge bottom --align right --widthtype request --height 24; sleep 1; }
+start_wedge() {
+  # The installer's steps, on a new machine: make the settings folder, then let the wedge write
+  # its mode, settings and FirstRun files into it.
+  if [ ! -f "$SETTINGS_DIR/mode.dat" ]; then
+    mkdir -p "$SETTINGS_DIR"
+    mono "$WEDGE_DIR/ExcellaWedge.exe" /post-setup
+  fi
+  launch wedge mono "$WEDGE_DIR/ExcellaWedge.exe"
+}
+
+if [ "${1:-}" = "stop" ]; then
+  for name in $(echo $PIECES | tr ' ' '\n' | tac); do
+    if running "$name"; then kill "$(cat "$RUN_DIR/$name.pid")"; fi
+    rm -f "$RUN_DIR/$name.pid"
+  done
+  exit 0
+fi
+for name in $PIECES; do
+  running "$name" || "start_$name"
+done
+echo "Started on display $DISPLAY; logs and process ids in $RUN_DIR, settings in $SETTINGS_DIR."
