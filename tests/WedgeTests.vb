@@ -1,0 +1,119 @@
+Imports ExcellaWedge
+Imports VeldaNo
+
+''' <summary>
+''' The wedge's log levels, file names, licence refusals and settings password.
+''' </summary>
+Public Class WedgeTests
+
+    Private Class RecordingListener
+        Inherits LogListenerBase
+        Public ReadOnly Lines As New List(Of String)
+        Public Overrides Sub Write(ByVal llLevel As Log.LogLevel, ByVal astrMessages() As String)
+            Lines.AddRange(astrMessages)
+        End Sub
+    End Class
+
+    <Theory>
+    <InlineData(Log.LogLevel.Verbose, Log.LogLevel.Verbose, True)>
+    <InlineData(Log.LogLevel.Info, Log.LogLevel.Verbose, False)>
+    <InlineData(Log.LogLevel.Application, Log.LogLevel.Warning, True)>
+    <InlineData(Log.LogLevel.Error, Log.LogLevel.Warning, False)>
+    <InlineData(Log.LogLevel.Off, Log.LogLevel.Error, False)>
+    <InlineData(Log.LogLevel.Verbose, Log.LogLevel.Off, False)>
+    Public Sub ListenerGetsOnlyTheLevelsItAdmits(llListener As Log.LogLevel, llMessage As Log.LogLevel, blnAdmitted As Boolean)
+        Dim objListener As New RecordingListener With {.ListenerLevel = llListener}
+        Log.AddListener(objListener)
+        Log.Write(llMessage, "first" & vbCrLf & "second")
+        Assert.Equal(If(blnAdmitted, New String() {"first", "second"}, New String() {}), objListener.Lines.ToArray())
+        objListener.ListenerLevel = Log.LogLevel.Off
+    End Sub
+
+    Private Shared Function NamingSettings() As clsSettings
+        Dim objSettings As New clsSettings
+        objSettings.ScanNumber = 7
+        objSettings.ChequeSavePath = "/scans/good"
+        objSettings.ChequeSaveFileName = "Cheque"
+        objSettings.ChequeSaveAddScanNumber = True
+        objSettings.ChequeSaveAddSerial = True
+        objSettings.ChequeSaveAddTime = False
+        objSettings.MicrBadReadSavePath = "/scans/bad"
+        objSettings.MicrBadReadFileName = "Bad_%d_%t_%s_%h_%n_%%"
+        objSettings.MicrBadReadDateFormat = "dd/MM/yyyy"
+        objSettings.MicrMissingFieldsSavePath = "/scans/missing"
+        objSettings.IDCardSavePath = "/scans/id"
+        Return objSettings
+    End Function
+
+    ''' <summary>
+    ''' A good read takes the ChequeSave parts in screen order and the side's suffix; the others
+    ''' take their own path and variables; no folder set gives no name, so nothing is saved.
+    ''' </summary>
+    <Theory>
+    <InlineData("U000123U T062000T 12345678U", True, ImageSide.Front, "/scans/good/Cheque_000123_062000_12345678_20240131_SN1_7_FRONT")>
+    <InlineData("U000123U T062000T 12345678U", True, ImageSide.None, "/scans/good/Cheque_000123_062000_12345678_20240131_SN1_7")>
+    <InlineData("U0001?3U T062000T 12345678U", True, ImageSide.Back, "/scans/bad/Bad_31012024_093005_BACK_SN1_7_%")>
+    <InlineData("T062000T 12345678U", False, ImageSide.Front, "/scans/missing/MissingFields_20240131_093005_FRONT")>
+    <InlineData("", False, ImageSide.Front, "")>
+    Public Sub ChequeFileNameFollowsTheReadAndTheSettings(strMicr As String, blnFieldsValid As Boolean, isSide As ImageSide, strExpected As String)
+        modGeneral.Settings = NamingSettings()
+        Dim strName As String = modVariableSubstitution.GetChequeFileName(isSide, New Date(2024, 1, 31, 9, 30, 5), strMicr, "000123", "062000", "12345678", "SN1", blnFieldsValid)
+        Assert.Equal(strExpected, strName.Replace("\", "/"))
+    End Sub
+
+    <Fact>
+    Public Sub IDCardFileNameUsesItsOwnFormat()
+        modGeneral.Settings = NamingSettings()
+        modGeneral.Settings.IDCardFileName = "ID_%n_%d"
+        Assert.Equal("/scans/id/ID_7_20240131", modVariableSubstitution.GetIDCardFileName(ImageSide.Front, New Date(2024, 1, 31)).Replace("\", "/"))
+    End Sub
+
+    ''' <summary>
+    ''' No key is made here: each text is empty, not DES text, or DES text of fields that no check
+    ''' lets pass (one field, a version that is not a number or not this program's, an expired or
+    ''' unreadable date, an enterprise key without a name).
+    ''' </summary>
+    <Theory>
+    <InlineData(Nothing, False)>
+    <InlineData("", False)>
+    <InlineData("not a key", False)>
+    <InlineData("AAAAAAAAAAA=", False)>
+    <InlineData("SN1", True)>
+    <InlineData("SN1" & vbNullChar & "x", True)>
+    <InlineData("SN1" & vbNullChar & "0", True)>
+    <InlineData("SN1" & vbNullChar & "1" & vbNullChar & "20000101", True)>
+    <InlineData("SN1" & vbNullChar & "1" & vbNullChar & "2099-01-01", True)>
+    <InlineData("Enterprise" & vbNullChar & "Bank" & vbNullChar & "0", True)>
+    <InlineData("Enterprise" & vbNullChar & vbNullChar & "1", True)>
+    Public Sub MalformedKeysAreRefusedWithoutExceptions(strText As String, blnEncrypt As Boolean)
+        Dim strKey As String = If(blnEncrypt, modEncryption.DESEncryptString(strText), strText)
+        Assert.False(modSecurity.ValidateKey("SN1", strKey))
+        Assert.False(modSecurity.ValidateEnterpriseKey(strKey))
+        Assert.Equal("", modSecurity.GetEnterpriseKeyName(strKey))
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedDeviceRunsOnTheTrial()
+        Assert.Equal(30, TrialPeriod.Instance.GetTrialPeriodLeft("TRIAL-" & Guid.NewGuid().ToString("N")))
+    End Sub
+
+    ''' <summary>
+    ''' The password is set as the Security tab sets it; the encoded default is left as it is.
+    ''' </summary>
+    <Theory>
+    <InlineData("secret", True, True)>
+    <InlineData("Secret", True, False)>
+    <InlineData("", False, False)>
+    Public Sub SettingsOpenOnlyWithThePassword(strTyped As String, blnSetPassword As Boolean, blnAccepted As Boolean)
+        modGeneral.Settings = New clsSettings
+        If blnSetPassword Then modGeneral.Settings.SettingsPassword = modEncryption.DESEncryptString("secret")
+        Using frm As New frmAcceptPassword
+            frm.Show()
+            frm.txtPassword.Text = strTyped
+            frm.butOk.PerformClick()
+            Assert.Equal(blnAccepted, frm.DialogResult = System.Windows.Forms.DialogResult.OK)
+            Assert.Equal(blnAccepted, frm.lblResult.Text = "")
+        End Using
+    End Sub
+
+End Class
