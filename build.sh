@@ -3,15 +3,15 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-gcc -shared -fPIC -O2 -o stubs/user32/libuser32.so stubs/user32/user32.c
+# The keyboard's stand-in: Windows' user32 and the focused application, for the wedge's P/Invokes.
+gcc -shared -fPIC -O2 -Wall -o stubs/user32/user32.so stubs/user32/user32.c
 for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 001_ExcellaWedge/src/ExcellaWedge.vbproj \
          003_ExcellaCmd/src/ExcellaCmd.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
 done
-# The keyboard's stand-in and the dllmap that points the wedge's user32 calls at it go next to
-# each ExcellaWedge.exe.
-for d in 001_ExcellaWedge/src/bin/Debug/net48 tests/bin/Debug/net48; do
-  if [ -f "$d/ExcellaWedge.exe" ]; then cp stubs/user32/libuser32.so stubs/user32/ExcellaWedge.exe.config "$d"; fi
+# Mono reaches the keyboard's stand-in through a dllmap beside each ExcellaWedge.exe built.
+find . -path '*/bin/*' -name ExcellaWedge.exe | while read -r f; do
+  printf '<configuration>\n  <dllmap dll="user32.dll" target="%s"/>\n</configuration>\n' "$PWD/stubs/user32/user32.so" > "$f.config"
 done
 [ "${1:-}" = "--no-test" ] && exit 0
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"

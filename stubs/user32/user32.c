@@ -1,8 +1,8 @@
 /*
  * A stand-in for Windows' user32.dll and for the application that has the keyboard focus.
  * No part of the product: it lets the wedge type under Mono on Linux, where there is no user32.
- * Mono reaches it through the dllmap for user32.dll in ExcellaWedge.exe.config (build.sh puts both
- * next to each ExcellaWedge.exe).
+ * Mono reaches it through <dllmap dll="user32.dll" target=".../user32.so"/> in ExcellaWedge.exe.config,
+ * which build.sh writes next to each ExcellaWedge.exe it builds.
  *
  * Only the calls the wedge makes are here:
  *  - GetActiveWindow / SetActiveWindow (modFocus): the calling thread's active window handle.
