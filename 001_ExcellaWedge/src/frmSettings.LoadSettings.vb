@@ -10,6 +10,7 @@ Partial Friend Class frmSettings
         LoadScanningSettings()
         LoadChequeImageSettings()
         LoadChequePrintingSettings()
+        chkMsrEnableDuplicateDetection.Checked = Settings.MsrEnableDuplicateDetection
         LoadIDCardSettings()
         LoadTimingSettings()
         LoadOtherSettings()
