@@ -69,7 +69,9 @@ Friend Class frmMain
             ' the next start.
             If (Not IO.File.Exists(IO.Path.Combine(clsSettings.SettingsFolder, "FirstRun")) OrElse IO.File.ReadAllText(IO.Path.Combine(clsSettings.SettingsFolder, "FirstRun")) = "1") Then
                 IO.File.WriteAllText(IO.Path.Combine(clsSettings.SettingsFolder, "FirstRun"), "0")
-                ShowConfiguration(True)
+                ' Queued after the hiding above: under Mono a dialog's message loop inside Load would
+                ' re-create the window before its handle is kept, and Invoke would then fail.
+                BeginInvoke(New MethodInvoker(Sub() ShowConfiguration(True)))
             End If
         Catch ex As Exception
             Log.WriteException("MainFormLoads", ex)
