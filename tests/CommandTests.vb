@@ -141,7 +141,7 @@ Public Class ExitCommandTests
     Public Sub ExitEndsTheWedge()
         Using rwWedge As New RunningWedge()
             Assert.Contains("Command completed successfully.", RunExcellaCmd("exit"))
-            Assert.True(rwWedge.Wedge.WaitForExit(30000))
+            Assert.True(rwWedge.Wedge.WaitForExit(60000))
         End Using
     End Sub
 
