@@ -37,7 +37,10 @@ start_wedge() {
 
 if [ "${1:-}" = "stop" ]; then
   for name in $(echo $PIECES | tr ' ' '\n' | tac); do
-    if running "$name"; then kill "$(cat "$RUN_DIR/$name.pid")"; fi
+    if running "$name"; then
+      kill "$(cat "$RUN_DIR/$name.pid")"
+      for _ in $(seq 100); do running "$name" || break; sleep 0.1; done
+    fi
     rm -f "$RUN_DIR/$name.pid"
   done
   exit 0
