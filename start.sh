@@ -9,7 +9,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 export DISPLAY="${EXCELLA_DISPLAY:-:42}"
-RUN_DIR="${RUN_DIR:-/tmp/excella}"
+RUN_DIR="${RUN_DIR:-/tmp/excella-${DISPLAY#:}}"
 export EXCELLA_TYPED_FILE="${EXCELLA_TYPED_FILE:-$RUN_DIR/typed.txt}"
 WEDGE_DIR="$PWD/001_ExcellaWedge/src/bin/Debug/net48"
 SETTINGS_DIR="/usr/share/Valtatia/Excella Wedge"
