@@ -21,8 +21,9 @@ Public Module modExcellaCmd
 End Module
 
 ''' <summary>
-''' Starts the wedge (tests/bin's ExcellaWedge.exe under Mono) for the tests of one class, past its
-''' first run, and waits until its API answers; stops it after them if it is still running.
+''' Starts the wedge (tests/bin's ExcellaWedge.exe under Mono) for the tests of one class, set up as
+''' the installer does (/post-setup) and past its first run, and waits until its API answers; stops
+''' it after them if it is still running.
 ''' </summary>
 Public Class RunningWedge
     Implements IDisposable
@@ -30,12 +31,10 @@ Public Class RunningWedge
     Public ReadOnly Wedge As Process
 
     Public Sub New()
-        Directory.CreateDirectory(clsSettings.SettingsFolder)
-        File.WriteAllText(Path.Combine(clsSettings.SettingsFolder, "FirstRun"), "0")
-        Dim psiStart As New ProcessStartInfo("mono", "ExcellaWedge.exe")
-        psiStart.UseShellExecute = False
-        psiStart.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory
-        Wedge = Process.Start(psiStart)
+        Directory.CreateDirectory(clsSettings.LocalMachineSettingsFolder)
+        StartWedge("/post-setup").WaitForExit()
+        File.WriteAllText(Path.Combine(clsSettings.LocalMachineSettingsFolder, "FirstRun"), "0")
+        Wedge = StartWedge("")
         For intTry As Integer = 1 To 60
             If RunExcellaCmd("reload").Contains("Command completed successfully.") Then Return
             Threading.Thread.Sleep(500)
@@ -43,12 +42,19 @@ Public Class RunningWedge
         Throw New TimeoutException("The wedge's API did not answer.")
     End Sub
 
+    Private Shared Function StartWedge(ByVal strArguments As String) As Process
+        Dim psiStart As New ProcessStartInfo("mono", "ExcellaWedge.exe " & strArguments)
+        psiStart.UseShellExecute = False
+        psiStart.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory
+        Return Process.Start(psiStart)
+    End Function
+
     ''' <summary>
     ''' The wedge's saved settings file (or its backup) as XML.
     ''' </summary>
     Public Function SavedSettings(Optional ByVal blnBackup As Boolean = False) As XmlDocument
         SavedSettings = New XmlDocument()
-        SavedSettings.Load(If(blnBackup, clsSettings.SettingsFileLocationBackup, clsSettings.SettingsFileLocation))
+        SavedSettings.Load(If(blnBackup, clsSettings.SettingsFileLocationDesktopModeBackup, clsSettings.SettingsFileLocationDesktopMode))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -97,8 +103,8 @@ Public Class CommandTests
         Dim xmlSaved As XmlDocument = m_rwWedge.SavedSettings()
         Assert.Equal("300", xmlSaved.SelectSingleNode("/clsSettings/ScanningResolution").InnerText)
         Assert.Equal("Uploaded Configuration.imagesafe", xmlSaved.SelectSingleNode("/clsSettings/ChequeOutputFormatFile").InnerText)
-        Assert.Equal("<ACCNO><13>" & vbCrLf, File.ReadAllText(Path.Combine(clsSettings.SettingsFolder, "Predefined Formats", "Uploaded Configuration.imagesafe")))
-        Assert.Equal("Track1,Track2,Track3" & vbCrLf & "False,True,False" & vbCrLf, File.ReadAllText(Path.Combine(clsSettings.SettingsFolder, "Predefined MSR Formats", xmlSaved.SelectSingleNode("/clsSettings/MsrOutputFormatFile").InnerText)))
+        Assert.Equal("<ACCNO><13>" & vbCrLf, File.ReadAllText(Path.Combine(clsSettings.LocalMachineSettingsFolder, "Predefined Formats", "Uploaded Configuration.imagesafe")))
+        Assert.Equal("Track1,Track2,Track3" & vbCrLf & "False,True,False" & vbCrLf, File.ReadAllText(Path.Combine(clsSettings.LocalMachineSettingsFolder, "Predefined MSR Formats", xmlSaved.SelectSingleNode("/clsSettings/MsrOutputFormatFile").InnerText)))
         Directory.Delete(strFolder, True)
     End Sub
 
@@ -111,7 +117,7 @@ Public Class CommandTests
         Dim xmlSettings As XmlDocument = m_rwWedge.SavedSettings()
         Dim strScanNumber As String = CStr(CInt(xmlSettings.SelectSingleNode("/clsSettings/ScanNumber").InnerText) + 17)
         xmlSettings.SelectSingleNode("/clsSettings/ScanNumber").InnerText = strScanNumber
-        xmlSettings.Save(clsSettings.SettingsFileLocation)
+        xmlSettings.Save(clsSettings.SettingsFileLocationDesktopMode)
 
         Assert.Contains("Command completed successfully.", RunExcellaCmd("reload"))
 
