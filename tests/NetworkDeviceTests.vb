@@ -16,9 +16,13 @@ Public Class ScannerStandIn
     Private ReadOnly m_pStub As Process
 
     Public Sub New()
+        Me.New("EXCELLASTX")
+    End Sub
+
+    Friend Sub New(ByVal strMachine As String)
         Address = New Uri("http://127.0.0.1:" & FreePort() & "/")
         Dim strExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..\..\..\..\stubs\ScannerStub\bin\Debug\net48\ScannerStub.exe".Replace("\"c, Path.DirectorySeparatorChar)))
-        Dim psiStart As New ProcessStartInfo("mono", """" & strExe & """ --http " & Address.ToString & " --drop """ & DropFolder & """ --serial SN-TEST --machine EXCELLASTX")
+        Dim psiStart As New ProcessStartInfo("mono", """" & strExe & """ --http " & Address.ToString & " --drop """ & DropFolder & """ --serial SN-TEST --machine " & strMachine)
         psiStart.UseShellExecute = False
         psiStart.RedirectStandardOutput = True
         Dim mreReady As New Threading.ManualResetEvent(False)

@@ -51,16 +51,12 @@ Module modDataOutput
                 End If
             End If
 
-            ' Removes every B and b anywhere in the track, not only the format code. The
-            ' lead-sentinel step below then stops at the first digit.
+            ' Removes the format code: the first B or b before any digit, so a B in the name
+            ' stays. The lead-sentinel step below then stops at the first digit.
             If g_objMSR.IsRemoveBIN Then
-                strTrack1 = strTrack1.Replace("B", "")
-                strTrack2 = strTrack2.Replace("B", "")
-                strTrack3 = strTrack3.Replace("B", "")
-
-                strTrack1 = strTrack1.Replace("b", "")
-                strTrack2 = strTrack2.Replace("b", "")
-                strTrack3 = strTrack3.Replace("b", "")
+                strTrack1 = System.Text.RegularExpressions.Regex.Replace(strTrack1, "^([^0-9Bb]*)[Bb]", "$1")
+                strTrack2 = System.Text.RegularExpressions.Regex.Replace(strTrack2, "^([^0-9Bb]*)[Bb]", "$1")
+                strTrack3 = System.Text.RegularExpressions.Regex.Replace(strTrack3, "^([^0-9Bb]*)[Bb]", "$1")
             End If
 
             'Special handling for Start sentinel
