@@ -13,16 +13,10 @@ for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 002
 done
 # Mono reaches the stand-ins through a dllmap beside each VeldaNo.dll and ExcellaWedge.exe built.
 find . -path '*/bin/*' -name VeldaNo.dll | while read -r f; do
-  printf '<configuration>
-  <dllmap dll="kernel32.dll" target="%s"/>
-</configuration>
-' "$PWD/stubs/kernel32/kernel32.so" > "$f.config"
+  printf '<configuration>\n  <dllmap dll="kernel32.dll" target="%s"/>\n</configuration>\n' "$PWD/stubs/kernel32/kernel32.so" > "$f.config"
 done
 find . -path '*/bin/*' -name ExcellaWedge.exe | while read -r f; do
-  printf '<configuration>
-  <dllmap dll="user32.dll" target="%s"/>
-</configuration>
-' "$PWD/stubs/user32/user32.so" > "$f.config"
+  printf '<configuration>\n  <dllmap dll="user32.dll" target="%s"/>\n</configuration>\n' "$PWD/stubs/user32/user32.so" > "$f.config"
 done
 [ "${1:-}" = "--no-test" ] && exit 0
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
