@@ -12,6 +12,7 @@ Public Class MsrIdTests
 
     Private ReadOnly m_strTyped As String = Path.Combine(Path.GetTempPath, "msr-typed-" & Guid.NewGuid.ToString("N") & ".txt")
     Private ReadOnly m_strIDFolder As String = Path.Combine(Path.GetTempPath, "idcards-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly m_stsOld As clsSettings = modGeneral.Settings
 
     Public Sub New()
         Environment.SetEnvironmentVariable("EXCELLA_TYPED_FILE", m_strTyped)
@@ -23,6 +24,7 @@ Public Class MsrIdTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        modGeneral.Settings = m_stsOld
         Environment.SetEnvironmentVariable("EXCELLA_TYPED_FILE", Nothing)
         File.Delete(m_strTyped)
         Directory.Delete(m_strIDFolder, True)
