@@ -19,7 +19,6 @@ Public Class MsrIdTests
         Directory.CreateDirectory(m_strIDFolder)
         modGeneral.Settings = New clsSettings
         Settings.IDCardSavePath = m_strIDFolder
-        Settings.IDCardFileName = "IDCard_%n_%s"
         Settings.ScanningImageFormatIDCard = "PNG"
     End Sub
 
