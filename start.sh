@@ -11,9 +11,14 @@ export MONO_IOMAP=all
 export DISPLAY="${EXCELLA_DISPLAY:-:42}"
 RUN_DIR="${RUN_DIR:-/tmp/excella-${DISPLAY#:}}"
 export EXCELLA_TYPED_FILE="${EXCELLA_TYPED_FILE:-$RUN_DIR/typed.txt}"
+# The scanner's stand-in: documents dropped into EXCELLA_DROP are scanned; the USB stand-in reaches
+# it at EXCELLA_USB_STUB, the network device (ConnectionType "Network") at EXCELLA_HTTP.
+export EXCELLA_DROP="${EXCELLA_DROP:-$RUN_DIR/drop}"
+export EXCELLA_HTTP="${EXCELLA_HTTP:-http://127.0.0.1:8700/}"
+export EXCELLA_USB_STUB="${EXCELLA_USB_STUB:-127.0.0.1:8701}"
 WEDGE_DIR="$PWD/001_ExcellaWedge/src/bin/Debug/net48"
 SETTINGS_DIR="/usr/share/Valtatia/Excella Wedge"
-PIECES="display tray wedge"
+PIECES="display tray scanner wedge"
 mkdir -p "$RUN_DIR"
 
 running() { [ -f "$RUN_DIR/$1.pid" ] && kill -0 "$(cat "$RUN_DIR/$1.pid")" 2>/dev/null; }
@@ -25,6 +30,11 @@ start_display() {
   for _ in $(seq 50); do xdpyinfo >/dev/null 2>&1 && return; sleep 0.1; done
 }
 start_tray() { launch tray trayer --edge bottom --align right --widthtype request --height 24; sleep 1; }
+start_scanner() {
+  launch scanner mono "$PWD/stubs/ScannerStub/bin/Debug/net48/ScannerStub.exe" --drop "$EXCELLA_DROP" \
+    --http "$EXCELLA_HTTP" --usb-port "${EXCELLA_USB_STUB##*:}" ${EXCELLA_SCANNER_OPTIONS:-}
+  for _ in $(seq 100); do grep -q "ready" "$RUN_DIR/scanner.log" 2>/dev/null && return; sleep 0.1; done
+}
 start_wedge() {
   # The installer's steps, on a new machine: make the settings folder, then let the wedge write
   # its mode, settings and FirstRun files into it.
