@@ -3,21 +3,20 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-# The keyboard's stand-in: Windows' user32 and the focused application, for the wedge's P/Invokes.
-gcc -shared -fPIC -O2 -Wall -o stubs/user32/user32.so stubs/user32/user32.c
-# The USB stand-in: Windows' kernel32 and the scanner's driver, for VeldaNo's P/Invokes.
+# The stand-ins for Windows' DLLs: kernel32 with the scanner's USB driver (VeldaNo's P/Invokes),
+# and user32 with the focused application (the wedge's).
 gcc -shared -fPIC -pthread -O2 -Wall -o stubs/kernel32/kernel32.so stubs/kernel32/kernel32.c
+gcc -shared -fPIC -O2 -Wall -o stubs/user32/user32.so stubs/user32/user32.c
 for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 002_VeldaNo/example/VeldaNoExample.vbproj \
          001_ExcellaWedge/src/ExcellaWedge.vbproj 003_ExcellaCmd/src/ExcellaCmd.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
 done
-# Mono reaches the keyboard's stand-in through a dllmap beside each ExcellaWedge.exe built.
-find . -path '*/bin/*' -name ExcellaWedge.exe | while read -r f; do
-  printf '<configuration>\n  <dllmap dll="user32.dll" target="%s"/>\n</configuration>\n' "$PWD/stubs/user32/user32.so" > "$f.config"
-done
-# Mono reaches the USB stand-in through a dllmap beside each VeldaNo.dll built.
+# Mono reaches the stand-ins through a dllmap beside each VeldaNo.dll and ExcellaWedge.exe built.
 find . -path '*/bin/*' -name VeldaNo.dll | while read -r f; do
   printf '<configuration>\n  <dllmap dll="kernel32.dll" target="%s"/>\n</configuration>\n' "$PWD/stubs/kernel32/kernel32.so" > "$f.config"
+done
+find . -path '*/bin/*' -name ExcellaWedge.exe | while read -r f; do
+  printf '<configuration>\n  <dllmap dll="user32.dll" target="%s"/>\n</configuration>\n' "$PWD/stubs/user32/user32.so" > "$f.config"
 done
 [ "${1:-}" = "--no-test" ] && exit 0
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
