@@ -57,6 +57,7 @@ Public Class ChequeScanTests
         modGeneral.Settings = New clsSettings With {.AifMode = amMode, .AifSequenceNumberSource = asnsSource, .AifSequenceNumber = 41, .ImagePreviewCaptureAmount = True,
                                                     .AifUploadOutputFolder = strFolder, .AifFilePrefix = "AIF", .AifFileNameFormat = "%p_%n"}
         Directory.CreateDirectory(clsSettings.SettingsFolder)
+        Dim strOldSequence As String = If(File.Exists(clsSettings.AifSequenceFileLocation), File.ReadAllText(clsSettings.AifSequenceFileLocation), Nothing)
         File.WriteAllText(clsSettings.AifSequenceFileLocation, "41")
         Try
             m_sisStub.Drop("a1.chq", "U000123U 062-000T 12345678U " & strTran & " /0000012550/")
@@ -80,7 +81,7 @@ Public Class ChequeScanTests
             End If
         Finally
             modGeneral.Settings = stsOld
-            File.Delete(clsSettings.AifSequenceFileLocation)
+            If strOldSequence Is Nothing Then File.Delete(clsSettings.AifSequenceFileLocation) Else File.WriteAllText(clsSettings.AifSequenceFileLocation, strOldSequence)
             Directory.Delete(strFolder, True)
         End Try
     End Sub
