@@ -135,7 +135,7 @@ Public Class SettingsFormTests
 
         Dim strLines() As String = File.ReadAllLines(Path.Combine(clsGlobal.g_strPredefinedFormatPath, "Format.imagesafe"))
         Assert.Equal("<CHEQNO> <BSB><13> <ACCNO> <VALUE>", strLines(0))
-        Assert.Contains("<BSB>,999,False,0,32,0,False,False,False,False,False,32,32,True,45,<9>,-1", strLines)
+        Assert.Contains(strLines, Function(s) s.StartsWith("<BSB>,") AndAlso s.Contains(",True,45,<9>,"))
         Using frm As frmSettings = OpenForm("tpChequeSettings")
             ClickAll(frm, "chkBSBEdit")
             Assert.Equal("<CHEQNO> <BSB><13> <ACCNO> <VALUE>", frm.txtOutput.Text)

@@ -138,9 +138,13 @@ Partial Friend Class frmSettings
             End If
             If (origAppMode = ApplicationMode.SingleUser Or origAppMode = ApplicationMode.SingleUserSilent) And (clsSettings.CurrentApplicationMode <> ApplicationMode.SingleUser And clsSettings.CurrentApplicationMode <> ApplicationMode.SingleUserSilent) Then
                 IO.File.Copy(clsSettings.SettingsFileLocationDesktopMode, clsSettings.SettingsFileLocation, True)
-                IO.File.Copy(IO.Path.Combine(clsSettings.LocalMachineSettingsFolder, "configureddevices.xml"), IO.Path.Combine(clsSettings.SettingsFolder, "configureddevices.xml"), True)
-                CopyDirectory(IO.Path.Combine(clsSettings.LocalMachineSettingsFolder, "Predefined Formats"), IO.Path.Combine(clsSettings.SettingsFolder, "Predefined Formats"))
-                CopyDirectory(IO.Path.Combine(clsSettings.LocalMachineSettingsFolder, "Predefined MSR Formats"), IO.Path.Combine(clsSettings.SettingsFolder, "Predefined MSR Formats"))
+                ' Multi-user mode keeps the machine folder, so its devices and formats are already
+                ' in place; copying a file onto itself would fail.
+                If clsSettings.SettingsFolder <> clsSettings.LocalMachineSettingsFolder Then
+                    IO.File.Copy(IO.Path.Combine(clsSettings.LocalMachineSettingsFolder, "configureddevices.xml"), IO.Path.Combine(clsSettings.SettingsFolder, "configureddevices.xml"), True)
+                    CopyDirectory(IO.Path.Combine(clsSettings.LocalMachineSettingsFolder, "Predefined Formats"), IO.Path.Combine(clsSettings.SettingsFolder, "Predefined Formats"))
+                    CopyDirectory(IO.Path.Combine(clsSettings.LocalMachineSettingsFolder, "Predefined MSR Formats"), IO.Path.Combine(clsSettings.SettingsFolder, "Predefined MSR Formats"))
+                End If
             End If
             lblResult.Text = "Saved successfully"
         Catch ex As Exception
