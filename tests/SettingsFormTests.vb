@@ -5,8 +5,8 @@ Imports ExcellaWedge
 
 ''' <summary>
 ''' Drives the configuration screen (frmSettings) as a person does: the form is shown, its tab
-''' picked, its controls set and its buttons clicked. The wedge's settings folder is kept aside
-''' before each test and put back after it.
+''' picked, its controls set and its buttons clicked. Each test starts from an empty settings
+''' folder; the wedge's own is kept aside and put back after it.
 ''' </summary>
 Public Class SettingsFormTests
     Implements IDisposable
@@ -16,27 +16,39 @@ Public Class SettingsFormTests
     Private ReadOnly m_lstDialogs As New List(Of String)
 
     Public Sub New()
-        If Directory.Exists(m_strFolder) Then CopyFolder(m_strFolder, m_strKept)
-        clsSettings.CurrentApplicationMode = ApplicationMode.SingleUser
-        Settings = New clsSettings()
-        Settings.SaveSettings()
-        WriteFormat("Format.imagesafe", "<CHEQNO> <BSB> <ACCNO> <VALUE>")
-        Directory.CreateDirectory(clsGlobal.g_strPredefinedMSRFormatPath)
-        ' Saving the connection or the timing reaches the running wedge's device thread.
-        g_objMain = New frmMain()
-        g_objMain.m_pProcessor = New clsProcessor()
+        If Directory.Exists(m_strFolder) Then
+            CopyFolder(m_strFolder, m_strKept)
+            Directory.Delete(m_strFolder, True)
+        End If
+        Directory.CreateDirectory(m_strFolder)
+        Try
+            clsSettings.ConfiguredDevices.Clear()
+            ' Saving the connection or the timing reaches the running wedge's device thread.
+            g_objMain = New frmMain()
+            g_objMain.m_pProcessor = New clsProcessor()
+            clsSettings.CurrentApplicationMode = ApplicationMode.SingleUser
+            Settings = New clsSettings()
+            Settings.SaveSettings()
+            WriteFormat("Format.imagesafe", "<CHEQNO> <BSB> <ACCNO> <VALUE>")
+            Directory.CreateDirectory(clsGlobal.g_strPredefinedMSRFormatPath)
+        Catch
+            Dispose()
+            Throw
+        End Try
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList()
             frmOpen.Dispose()
         Next
-        g_objMain.m_pProcessor.Dispose()
-        g_objMain.Dispose()
-        g_objMain = Nothing
+        If g_objMain IsNot Nothing Then
+            If g_objMain.m_pProcessor IsNot Nothing Then g_objMain.m_pProcessor.Dispose()
+            g_objMain.Dispose()
+            g_objMain = Nothing
+        End If
         clsSettings.ConfiguredDevices.Clear()
         clsSettings.CurrentApplicationMode = ApplicationMode.SingleUser
-        Directory.Delete(m_strFolder, True)
+        If Directory.Exists(m_strFolder) Then Directory.Delete(m_strFolder, True)
         If Directory.Exists(m_strKept) Then
             CopyFolder(m_strKept, m_strFolder)
             Directory.Delete(m_strKept, True)
@@ -247,9 +259,9 @@ Public Class SettingsFormTests
             ClickAll(frm, "btnAscii btnExtendedAscii")
             Dim strTables As String = String.Join(vbLf, frm.OwnedForms.Select(Function(f) f.Controls(0).Text))
 
-            Assert.Contains("9" & vbTab & "TAB" & Environment.NewLine, strTables)
-            Assert.Contains("65" & vbTab & "A" & Environment.NewLine, strTables)
-            Assert.Contains("233" & vbTab & Chr(233) & Environment.NewLine, strTables)
+            Assert.Contains("9     TAB" & Environment.NewLine, strTables)
+            Assert.Contains("65    A" & Environment.NewLine, strTables)
+            Assert.Contains("233   " & Chr(233) & Environment.NewLine, strTables)
         End Using
     End Sub
 

@@ -290,21 +290,24 @@ Partial Friend Class frmSettings
         Dim strNames() As String = {"NUL", "SOH", "STX", "ETX", "EOT", "ENQ", "ACK", "BEL", "BS", "TAB", "LF", "VT", "FF", "CR", "SO", "SI", _
                                     "DLE", "DC1", "DC2", "DC3", "DC4", "NAK", "SYN", "ETB", "CAN", "EM", "SUB", "ESC", "FS", "GS", "RS", "US", "SPACE"}
         Dim sbTable As New System.Text.StringBuilder
+        Dim strChar As String
         Dim frmTable As New Form
         Dim txtTable As New TextBox
 
         For intCode As Integer = intFrom To intTo
             If intCode < strNames.Length Then
-                sbTable.AppendLine(intCode & vbTab & strNames(intCode))
+                strChar = strNames(intCode)
             ElseIf intCode = 127 Then
-                sbTable.AppendLine(intCode & vbTab & "DEL")
+                strChar = "DEL"
             Else
-                sbTable.AppendLine(intCode & vbTab & Chr(intCode))
+                strChar = Chr(intCode)
             End If
+            sbTable.AppendLine(intCode.ToString.PadRight(6) & strChar)
         Next
 
         txtTable.Multiline = True
         txtTable.ReadOnly = True
+        txtTable.TabStop = False
         txtTable.ScrollBars = ScrollBars.Vertical
         txtTable.Dock = DockStyle.Fill
         txtTable.Font = New Font(FontFamily.GenericMonospace, 10)
