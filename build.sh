@@ -5,8 +5,8 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 # The keyboard's stand-in: Windows' user32 and the focused application, for the wedge's P/Invokes.
 gcc -shared -fPIC -O2 -Wall -o stubs/user32/user32.so stubs/user32/user32.c
-for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 001_ExcellaWedge/src/ExcellaWedge.vbproj \
-         003_ExcellaCmd/src/ExcellaCmd.vbproj tests/Tests.vbproj; do
+for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 002_VeldaNo/example/VeldaNoExample.vbproj \
+         001_ExcellaWedge/src/ExcellaWedge.vbproj 003_ExcellaCmd/src/ExcellaCmd.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
 done
 # Mono reaches the keyboard's stand-in through a dllmap beside each ExcellaWedge.exe built.
