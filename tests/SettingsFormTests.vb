@@ -9,7 +9,26 @@ Imports ExcellaWedge
 ''' folder; the wedge's own is kept aside and put back after it.
 ''' </summary>
 Public Class SettingsFormTests
-    Implements IDisposable
+    Implements IDisposable, IClassFixture(Of SettingsFormTests.RunningWedge)
+
+    ''' <summary>
+    ''' The main window and its device thread, which saving the connection or the timing reaches;
+    ''' one for all the tests here.
+    ''' </summary>
+    Public Class RunningWedge
+        Implements IDisposable
+
+        Public Sub New()
+            g_objMain = New frmMain()
+            g_objMain.m_pProcessor = New clsProcessor()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            g_objMain.m_pProcessor.Dispose()
+            g_objMain.Dispose()
+            g_objMain = Nothing
+        End Sub
+    End Class
 
     Private ReadOnly m_strFolder As String = clsSettings.LocalMachineSettingsFolder
     Private ReadOnly m_strKept As String = Path.Combine(Path.GetTempPath(), "SettingsFormTests-" & Guid.NewGuid().ToString("N"))
@@ -23,9 +42,6 @@ Public Class SettingsFormTests
         Directory.CreateDirectory(m_strFolder)
         Try
             clsSettings.ConfiguredDevices.Clear()
-            ' Saving the connection or the timing reaches the running wedge's device thread.
-            g_objMain = New frmMain()
-            g_objMain.m_pProcessor = New clsProcessor()
             clsSettings.CurrentApplicationMode = ApplicationMode.SingleUser
             Settings = New clsSettings()
             Settings.SaveSettings()
@@ -41,11 +57,6 @@ Public Class SettingsFormTests
         For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList()
             frmOpen.Dispose()
         Next
-        If g_objMain IsNot Nothing Then
-            If g_objMain.m_pProcessor IsNot Nothing Then g_objMain.m_pProcessor.Dispose()
-            g_objMain.Dispose()
-            g_objMain = Nothing
-        End If
         clsSettings.ConfiguredDevices.Clear()
         clsSettings.CurrentApplicationMode = ApplicationMode.SingleUser
         If Directory.Exists(m_strFolder) Then Directory.Delete(m_strFolder, True)
