@@ -11,18 +11,26 @@ Imports VeldaNo
 Public Class ScannerStandIn
     Implements IDisposable
 
+    Public Const SERIAL As String = "SN-TEST"
     Public ReadOnly Address As Uri
     Public ReadOnly DropFolder As String = Path.Combine(Path.GetTempPath, "scanner-drop-" & Guid.NewGuid.ToString("N"))
     Private ReadOnly m_pStub As Process
+    Private ReadOnly m_blnUsb As Boolean
 
     Public Sub New()
         Me.New("EXCELLASTX")
     End Sub
 
-    Friend Sub New(ByVal strMachine As String)
+    ''' <summary>
+    ''' With blnUsb, the stand-in also takes the USB way in on a free port, and the USB stand-in
+    ''' (stubs/kernel32) is pointed at it through EXCELLA_USB_STUB.
+    ''' </summary>
+    Friend Sub New(ByVal strMachine As String, Optional ByVal blnUsb As Boolean = False)
         Address = New Uri("http://127.0.0.1:" & FreePort() & "/")
         Dim strExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..\..\..\..\stubs\ScannerStub\bin\Debug\net48\ScannerStub.exe".Replace("\"c, Path.DirectorySeparatorChar)))
-        Dim psiStart As New ProcessStartInfo("mono", """" & strExe & """ --http " & Address.ToString & " --drop """ & DropFolder & """ --serial SN-TEST --machine " & strMachine)
+        m_blnUsb = blnUsb
+        Dim intUsbPort As Integer = If(blnUsb, FreePort(), 0)
+        Dim psiStart As New ProcessStartInfo("mono", """" & strExe & """ --http " & Address.ToString & " --drop """ & DropFolder & """ --serial " & SERIAL & " --machine " & strMachine & If(blnUsb, " --usb-port " & intUsbPort, ""))
         psiStart.UseShellExecute = False
         psiStart.RedirectStandardOutput = True
         Dim mreReady As New Threading.ManualResetEvent(False)
@@ -30,6 +38,7 @@ Public Class ScannerStandIn
         AddHandler m_pStub.OutputDataReceived, Sub(sender, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("Scanner stand-in ready") Then mreReady.Set()
         m_pStub.BeginOutputReadLine()
         If Not mreReady.WaitOne(30000) Then Throw New TimeoutException("The scanner stand-in did not start.")
+        If blnUsb Then Environment.SetEnvironmentVariable("EXCELLA_USB_STUB", "127.0.0.1:" & intUsbPort)
     End Sub
 
     Public Shared Function FreePort() As Integer
@@ -44,6 +53,7 @@ Public Class ScannerStandIn
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If m_blnUsb Then Environment.SetEnvironmentVariable("EXCELLA_USB_STUB", Nothing)
         m_pStub.Kill()
         m_pStub.WaitForExit()
         Directory.Delete(DropFolder, True)
@@ -74,7 +84,7 @@ Public Class NetworkDeviceTests
     Public Sub OpenReadsCapabilitiesAndStatus()
         Using dDevice As Device = OpenDevice()
             Assert.True(dDevice.IsOpen)
-            Assert.Equal("SN-TEST", dDevice.DeviceSerial)
+            Assert.Equal(ScannerStandIn.SERIAL, dDevice.DeviceSerial)
             Assert.True(dDevice.DeviceSupportsAllMode)
             Assert.Equal(DeviceState.Online, dDevice.ReadDeviceStatus().State)
         End Using

@@ -3,35 +3,13 @@ Imports System.Diagnostics
 Imports VeldaNo
 
 ''' <summary>
-''' Starts the scanner's stand-in (stubs/ScannerStub) with its USB way in on a free local port and
-''' points the USB stand-in (stubs/kernel32) at it through EXCELLA_USB_STUB.
+''' The scanner's stand-in with its USB way in, reached through the USB stand-in.
 ''' </summary>
 Public Class UsbScannerFixture
-    Implements IDisposable
-
-    Public Const SERIAL As String = "USB00042"
-    Public ReadOnly DropFolder As String = Path.Combine(Path.GetTempPath(), "usbdrop" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly m_pScanner As Process
+    Inherits ScannerStandIn
 
     Public Sub New()
-        Dim intPort As Integer = ScannerStandIn.FreePort()
-        Dim strExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/ScannerStub/bin/Debug/net48/ScannerStub.exe"))
-        Dim psiStart As New ProcessStartInfo("mono", String.Format("""{0}"" --drop ""{1}"" --usb-port {2} --serial {3}", strExe, DropFolder, intPort, SERIAL))
-        psiStart.UseShellExecute = False
-        psiStart.RedirectStandardOutput = True
-        Dim mreReady As New Threading.ManualResetEvent(False)
-        m_pScanner = Process.Start(psiStart)
-        AddHandler m_pScanner.OutputDataReceived, Sub(sender, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("Scanner stand-in ready") Then mreReady.Set()
-        m_pScanner.BeginOutputReadLine()
-        If Not mreReady.WaitOne(30000) Then Throw New TimeoutException("The scanner stand-in did not start.")
-        Environment.SetEnvironmentVariable("EXCELLA_USB_STUB", "127.0.0.1:" & intPort)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Environment.SetEnvironmentVariable("EXCELLA_USB_STUB", Nothing)
-        m_pScanner.Kill()
-        m_pScanner.WaitForExit()
-        Directory.Delete(DropFolder, True)
+        MyBase.New("EXCELLASTX", True)
     End Sub
 End Class
 
@@ -64,7 +42,7 @@ Public Class UsbDeviceTests
     Public Sub OpenReadsSerialAndStatusThroughThePackets()
         Using d As Device = OpenFirstDevice()
             Assert.True(d.IsOpen)
-            Assert.Equal(UsbScannerFixture.SERIAL, d.DeviceSerial)
+            Assert.Equal(ScannerStandIn.SERIAL, d.DeviceSerial)
             Assert.Equal(FeederState.Empty, d.ReadDeviceStatus().AutoFeeder)
         End Using
     End Sub
