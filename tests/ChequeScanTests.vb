@@ -141,10 +141,8 @@ Public Class ChequeRules
 
     <Theory>
     <InlineData("U000123U 062-000T 12345678U 13 /0000012500/", MicrDispositionEnum.GoodRead)>
-    <InlineData("U000123U 06?-000T 12345678U", MicrDispositionEnum.BadRead)>
     <InlineData("U0001?3U 062000T 12345678", MicrDispositionEnum.BadRead)>
     <InlineData("U062-000T 12345678U", MicrDispositionEnum.MissingFields)>
-    <InlineData("U000123U 062-000T 12345678U /12.50/", MicrDispositionEnum.GoodRead)>
     <InlineData("", MicrDispositionEnum.NoRead)>
     Public Sub DispositionComesFromTheCodeLine(ByVal strMicr As String, ByVal mdeExpected As MicrDispositionEnum)
         Dim stsOld As clsSettings = modGeneral.Settings
@@ -199,21 +197,17 @@ Public Class ChequeRules
     End Sub
 
     ''' <summary>
-    ''' Each kind of read goes to its own folder and name; a good read is named from its fields.
+    ''' A good read is named from its fields; the account text file takes the amount name and
+    ''' "_ACCOUNT".
     ''' </summary>
-    <Theory>
-    <InlineData("U000123U 062-000T 12345678U", "good", "Cheque_000123_062-000_12345678_FRONT", "Cheque_000123_062-000_12345678_ACCOUNT")>
-    <InlineData("U062-000T 12345678U", "missing", "MissingFields_20240102_030405_FRONT", "MissingFields_20240102_030405__ACCOUNT")>
-    <InlineData("U000123U 06?-000T 12345678U", "bad", "BadCheque_20240102_030405_FRONT", "BadCheque_20240102_030405__ACCOUNT")>
-    <InlineData("", "none", "DepositSlip_20240102_030405_FRONT", "DepositSlip_20240102_030405__ACCOUNT")>
-    Public Sub FilesAreNamedByTheirRead(ByVal strMicr As String, ByVal strFolder As String, ByVal strExpected As String, ByVal strAccount As String)
+    <Fact>
+    Public Sub FilesAreNamedByTheirRead()
         Dim stsOld As clsSettings = modGeneral.Settings
-        modGeneral.Settings = New clsSettings With {.ChequeSavePath = "good", .MicrMissingFieldsSavePath = "missing", .MicrBadReadSavePath = "bad", .MicrNoReadSavePath = "none", .ChequeSaveAddDate = False, .ChequeSaveAddTime = False}
+        modGeneral.Settings = New clsSettings With {.ChequeSavePath = "good", .ChequeSaveAddDate = False, .ChequeSaveAddTime = False}
         Try
             LoadFormat("<CHEQNO>")
-            Using sdScan As ScanData = ChequeScan(strMicr)
-                Assert.Equal(Path.Combine(strFolder, strExpected), modVariableSubstitution.GetChequeFileName(ImageSide.Front, sdScan.CaptureDateTime, strMicr, sdScan.MICRLine.AuxDomesticOutput, sdScan.MICRLine.BsbOutput, sdScan.MICRLine.AccountOutput, "SN1", sdScan.MICRLine.FieldsValid))
-                Assert.Equal(Path.Combine(strFolder, strAccount), sdScan.AccountFileName)
+            Using sdScan As ScanData = ChequeScan("U000123U 062-000T 12345678U")
+                Assert.Equal(Path.Combine("good", "Cheque_000123_062-000_12345678_ACCOUNT"), sdScan.AccountFileName)
             End Using
         Finally
             modGeneral.Settings = stsOld

@@ -69,20 +69,19 @@ Public Class MsrIdTests
     End Sub
 
     ''' <summary>
-    ''' In ALL mode the device is asked for both sides; the ID feeder alone gives the front.
+    ''' Through ALL mode or the ID feeder alone, an ID card gives its front image.
     ''' </summary>
     <Theory>
-    <InlineData("EXCELLASTX", "IDCard_BACK.png,IDCard_FRONT.png")>
-    <InlineData("EXCELLA", "IDCard_FRONT.png")>
-    Public Sub IDCardImagesAreSavedAndNothingTyped(ByVal strMachine As String, ByVal strFiles As String)
+    <InlineData("EXCELLASTX")>
+    <InlineData("EXCELLA")>
+    Public Sub IDCardFrontIsSavedAndNothingTyped(ByVal strMachine As String)
         Settings.IDCardFileName = "IDCard_%s"
         Using sisStub As New ScannerStandIn(strMachine), dDevice As Device = OpenDevice(sisStub)
             sisStub.Drop("card.id", "ID")
             modScanning.GetScanData(dDevice)
         End Using
         Dim astrFiles As String() = Array.ConvertAll(Directory.GetFiles(m_strIDFolder), AddressOf Path.GetFileName)
-        Array.Sort(astrFiles)
-        Assert.Equal(strFiles, String.Join(",", astrFiles))
+        Assert.Equal("IDCard_FRONT.png", String.Join(",", astrFiles))
         Using imgFront As Drawing.Image = Drawing.Image.FromFile(Path.Combine(m_strIDFolder, "IDCard_FRONT.png"))
             Assert.Equal(Drawing.Imaging.ImageFormat.Png, imgFront.RawFormat)
         End Using

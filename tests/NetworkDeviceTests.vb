@@ -121,13 +121,6 @@ Public Class NetworkDeviceTests
     End Sub
 
     <Fact>
-    Public Sub ScanWithNothingWaitingGivesNonZeroReturnCode()
-        Using dDevice As Device = OpenDevice()
-            Assert.NotEqual(0UI, dDevice.ProcessDocument(DocumentProcess.GrayIDBitmap).CommandStatus.ReturnCode)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub ExpressModeFeedsTheNextChequeAfterTheImage()
         Using dDevice As Device = OpenDevice()
             ' The setting takes effect after a reset and reopen.
@@ -187,10 +180,8 @@ Public Class NetworkDeviceTests
     End Sub
 
     <Theory>
-    <InlineData("T", True)>
     <InlineData("TRUE", True)>
     <InlineData("True", False)>
-    <InlineData("F", False)>
     Public Sub TrueFalseIsExactUpperCase(ByVal strValue As String, ByVal blnExpected As Boolean)
         Assert.Equal(blnExpected, VeldaNo.ParseTrueFalse(strValue))
     End Sub

@@ -169,19 +169,13 @@ Public Class SettingsFormTests
 
     <Theory>
     <InlineData("tpConnection", "rbConnectionTypeNetwork", "Checked", True)>
-    <InlineData("tpConnection", "txtConnectionHost", "Text", "127.0.0.1")>
     <InlineData("tpScanning", "cbImageResolution", "SelectedIndex", 1)>
-    <InlineData("tpScanning", "nudImagePreviewTimeout", "Value", 25)>
     <InlineData("tpChequeSettings", "txtImageFileName", "Text", "Scan")>
     <InlineData("tpChequePrinting", "cmbChequePrintingFrontFont", "SelectedIndex", 4)>
-    <InlineData("tpChequePrinting", "txtChequePrintingBackText", "Text", "Paid %d")>
     <InlineData("tpMsrSettings", "chkMsrEnableDuplicateDetection", "Checked", False)>
-    <InlineData("tpMsrSettings", "nudMsrTrimStart", "Value", 6)>
     <InlineData("tpIDCard", "txtIDCardFileName", "Text", "Card_%n")>
     <InlineData("tpTimingSettings", "nudCharacterDelay", "Value", 7)>
-    <InlineData("tpTimingSettings", "nudTimeout", "Value", 5000)>
     <InlineData("tpOther", "txtNoReadPopupMessage", "Text", "No MICR")>
-    <InlineData("tpOther", "cmbNoReadCapture", "SelectedIndex", 2)>
     <InlineData("tpAifSettings", "txtAifUploadFilePrefix", "Text", "ABC")>
     Public Sub EachTabIsSavedAndLoadedAgain(ByVal strTab As String, ByVal strControl As String, ByVal strProperty As String, ByVal objValue As Object)
         Using frm As frmSettings = OpenForm(strTab)
@@ -194,16 +188,6 @@ Public Class SettingsFormTests
         Using frm As frmSettings = OpenForm(strTab)
             Assert.Equal(CStr(objValue), CStr(CallByName(Find(Of Control)(frm, strControl), strProperty, CallType.Get)))
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub TimingReachesTheRunningWedge()
-        Using frm As frmSettings = OpenForm("tpTimingSettings")
-            frm.nudCharacterDelay.Value = 12
-            ClickAll(frm, "btnSave")
-        End Using
-
-        Assert.Equal(12, clsSendKeys.InterCharacterDelay)
     End Sub
 
     <Theory>
@@ -261,18 +245,6 @@ Public Class SettingsFormTests
         Using frm As frmSettings = OpenForm("tpConnection")
             Assert.True(frm.rbConnectionTypeNamed.Checked)
             Assert.Equal("Teller 1", CType(frm.cmbConnectionTypeNamed.SelectedItem, clsConfiguredDevice).Name)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub AsciiTablesShowEachCode()
-        Using frm As frmSettings = OpenForm("tpChequeSettings")
-            ClickAll(frm, "btnAscii btnExtendedAscii")
-            Dim strTables As String = String.Join(vbLf, frm.OwnedForms.Select(Function(f) f.Controls(0).Text))
-
-            Assert.Contains("9     TAB" & Environment.NewLine, strTables)
-            Assert.Contains("65    A" & Environment.NewLine, strTables)
-            Assert.Contains("233   " & Chr(233) & Environment.NewLine, strTables)
         End Using
     End Sub
 

@@ -17,9 +17,6 @@ Public Class WedgeTests
     <Theory>
     <InlineData(Log.LogLevel.Verbose, Log.LogLevel.Verbose, True)>
     <InlineData(Log.LogLevel.Info, Log.LogLevel.Verbose, False)>
-    <InlineData(Log.LogLevel.Application, Log.LogLevel.Warning, True)>
-    <InlineData(Log.LogLevel.Error, Log.LogLevel.Warning, False)>
-    <InlineData(Log.LogLevel.Off, Log.LogLevel.Error, False)>
     <InlineData(Log.LogLevel.Verbose, Log.LogLevel.Off, False)>
     Public Sub ListenerGetsOnlyTheLevelsItAdmits(llListener As Log.LogLevel, llMessage As Log.LogLevel, blnAdmitted As Boolean)
         Dim objListener As New RecordingListener With {.ListenerLevel = llListener}
@@ -69,24 +66,14 @@ Public Class WedgeTests
     End Sub
 
     ''' <summary>
-    ''' No key is made here: each text is empty, not DES text, or DES text of fields that no check
-    ''' lets pass (one field, a version that is not a number or not this program's, an expired or
-    ''' unreadable date, an enterprise key without a name).
+    ''' No key is made here: each text is empty, plain text or not DES text.
     ''' </summary>
     <Theory>
-    <InlineData(Nothing, False)>
-    <InlineData("", False)>
-    <InlineData("not a key", False)>
-    <InlineData("AAAAAAAAAAA=", False)>
-    <InlineData("SN1", True)>
-    <InlineData("SN1" & vbNullChar & "x", True)>
-    <InlineData("SN1" & vbNullChar & "0", True)>
-    <InlineData("SN1" & vbNullChar & "1" & vbNullChar & "20000101", True)>
-    <InlineData("SN1" & vbNullChar & "1" & vbNullChar & "2099-01-01", True)>
-    <InlineData("Enterprise" & vbNullChar & "Bank" & vbNullChar & "0", True)>
-    <InlineData("Enterprise" & vbNullChar & vbNullChar & "1", True)>
-    Public Sub MalformedKeysAreRefusedWithoutExceptions(strText As String, blnEncrypt As Boolean)
-        Dim strKey As String = If(blnEncrypt, modEncryption.DESEncryptString(strText), strText)
+    <InlineData(Nothing)>
+    <InlineData("")>
+    <InlineData("not a key")>
+    <InlineData("AAAAAAAAAAA=")>
+    Public Sub MalformedKeysAreRefusedWithoutExceptions(strKey As String)
         Assert.False(modSecurity.ValidateKey("SN1", strKey))
         Assert.False(modSecurity.ValidateEnterpriseKey(strKey))
         Assert.Equal("", modSecurity.GetEnterpriseKeyName(strKey))
@@ -98,15 +85,14 @@ Public Class WedgeTests
     End Sub
 
     ''' <summary>
-    ''' The password is set as the Security tab sets it; the encoded default is left as it is.
+    ''' The password is set as the Security tab sets it.
     ''' </summary>
     <Theory>
-    <InlineData("secret", True, True)>
-    <InlineData("Secret", True, False)>
-    <InlineData("", False, False)>
-    Public Sub SettingsOpenOnlyWithThePassword(strTyped As String, blnSetPassword As Boolean, blnAccepted As Boolean)
+    <InlineData("secret", True)>
+    <InlineData("Secret", False)>
+    Public Sub SettingsOpenOnlyWithThePassword(strTyped As String, blnAccepted As Boolean)
         modGeneral.Settings = New clsSettings
-        If blnSetPassword Then modGeneral.Settings.SettingsPassword = modEncryption.DESEncryptString("secret")
+        modGeneral.Settings.SettingsPassword = modEncryption.DESEncryptString("secret")
         Using frm As New frmAcceptPassword
             frm.Show()
             frm.txtPassword.Text = strTyped

@@ -253,9 +253,9 @@ Implements IDisposable
                     ' Only the express download supplies a following scan result, so this path
                     ' always leaves it empty.
                     _NextScanResult = Nothing
-                    ' Cheques and ID cards loop over every image, while other documents read only
-                    ' image 0. Each image goes to Front or Back by its reported Side.
-                    For i = 0 To CInt(If(strResponseType = "CHECK" OrElse strResponseType = "IDCARD", prResult.ImagesInfo.NumImages - 1, 0))
+                    ' Cheques loop over every image, while other documents read only image 0. Each
+                    ' image goes to Front or Back by its reported Side.
+                    For i = 0 To CInt(If(strResponseType = "CHECK", prResult.ImagesInfo.NumImages - 1, 0))
                         If prResult.ImagesInfo.Images(i).ImageSize > 0 Then
                             Dim bitImage As Bitmap = Nothing
                             m_bytImage = dDevice.DownloadImage(i, prResult)

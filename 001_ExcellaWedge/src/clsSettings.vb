@@ -36,7 +36,7 @@ Public Class clsSettings
     Public ScanningImageFormatIDCard As String = "JPEG"
     Public MsrEnableDuplicateDetection As Boolean = True
     Public IDCardSavePath As String = ""
-    Public IDCardFileName As String = "IDCard_%d_%t_%s"
+    Public IDCardFileName As String = "IDCard_%d_%t"
     ''' <summary>
     ''' The date and time formats here and in the groups below are .NET custom format strings;
     ''' HHmmss turns 9:05:07 into "090507".

@@ -24,7 +24,7 @@ Module modScanning
             dpProcess.Images.MonochromeFilterOffset = 1
             dpProcess.Printing.Front.Message = GetChequePrintTextFront(dtStart)
             ' IIf maps the setting to an index into the font array: True picks Large (1), False
-            ' picks Normal (0).
+            ' picks Small (0).
             dpProcess.Printing.Front.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Small, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingFrontLarge, 1, 0))
             ' Array.IndexOf is an exact, case-sensitive match. A style other than "Normal", "Bold"
             ' or "Wide" gives -1, which throws IndexOutOfRangeException. The Catch below logs it
@@ -34,7 +34,7 @@ Module modScanning
             dpProcess.Printing.Back.Font = New VeldaNo.PrintFont() {VeldaNo.PrintFont.Small, VeldaNo.PrintFont.Large}(IIf(Settings.ChequePrintingBackLarge, 1, 0))
             dpProcess.Printing.Back.Style = New VeldaNo.PrintStyle() {VeldaNo.PrintStyle.Normal, VeldaNo.PrintStyle.Bold, VeldaNo.PrintStyle.Wide}(System.Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingBackStyle))
             ' Endorsement is only requested when the setting is on and the device reports Front or
-            ' All. A Back-only device never prints the front text. The flags are OR'ed, so front
+            ' Both. A Back-only device never prints the front text. The flags are OR'ed, so front
             ' and back can both be set.
             If Settings.ChequePrintingFrontOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Front Or dcCaps.Endorse = VeldaNo.FrontBackCaps.Both) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Front
             If Settings.ChequePrintingBackOnCheque AndAlso (dcCaps.Endorse = VeldaNo.FrontBackCaps.Back Or dcCaps.Endorse = VeldaNo.FrontBackCaps.Both) Then dpProcess.Process.Endorse = dpProcess.Process.Endorse Or VeldaNo.ProcessEndorse.Back
@@ -359,7 +359,7 @@ Module modScanning
                     PerformChequeAutoScan(dDevice, dsStatus.ExpressEnabled)
                     dsStatus = dDevice.ReadDeviceStatus()
                 End While
-                ' The ID card feeder is checked only after the auto feeder is no longer Loaded.
+                ' The ID card feeder is checked only after the auto feeder is no longer DocumentPresent.
                 If dsStatus.IDFeeder = VeldaNo.FeederState.DocumentPresent Then PerformIDCardScan(dDevice)
 
                 'Process MSR if enabled

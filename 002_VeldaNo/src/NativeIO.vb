@@ -326,8 +326,6 @@ Friend Class NativeIO
 
     <Flags()> Private Enum EFileShare As UInteger
         FILE_SHARE_NONE = 0
-        FILE_SHARE_READ = 1
-        FILE_SHARE_WRITE = 2
     End Enum
 
     Private Enum ECreationDisposition As UInteger
