@@ -89,6 +89,22 @@ Public Class UsbDeviceTests
     End Sub
 
     <Fact>
+    Public Sub ScanSendsPrintingTextAsUtf8()
+        Dim wlLog As New WrittenLog
+        DeviceLog.AddListener(wlLog)
+        Try
+            Using d As Device = OpenFirstDevice()
+                Dim dpProcess As DocumentProcess = DocumentProcess.GrayCheckBitmapFront
+                dpProcess.Printing.Front.Message = "Bezahlt für Müller"
+                d.ProcessDocument(dpProcess)
+            End Using
+        Finally
+            DeviceLog.RemoveListener(wlLog)
+        End Try
+        Assert.Contains("<PrintFrontData>Bezahlt für Müller</PrintFrontData>", Text.Encoding.UTF8.GetString(wlLog.Written.ToArray))
+    End Sub
+
+    <Fact>
     Public Sub ExpressImageBringsTheNextChequesResult()
         Using d As Device = OpenFirstDevice()
             d.SetExpressMode(True)
@@ -107,5 +123,28 @@ Public Class UsbDeviceTests
                 d.SetExpressMode(False)
             End Using
         End Try
+    End Sub
+End Class
+
+''' <summary>
+''' Keeps the bytes that the library writes to the device, as DeviceLog hands them on.
+''' </summary>
+Public Class WrittenLog
+    Implements IDeviceLog
+
+    Public ReadOnly Written As New List(Of Byte)
+
+    Public Sub LogWrite(ByVal abytData() As Byte) Implements IDeviceLog.LogWrite
+        Written.AddRange(abytData)
+    End Sub
+    Public Sub LogIoctl(ByVal strMessage As String) Implements IDeviceLog.LogIoctl
+    End Sub
+    Public Sub LogIoctl(ByVal strMessage As String, ByVal abytData() As Byte) Implements IDeviceLog.LogIoctl
+    End Sub
+    Public Sub LogReceive(ByVal abytData() As Byte) Implements IDeviceLog.LogReceive
+    End Sub
+    Public Sub LogReceiveTimeout() Implements IDeviceLog.LogReceiveTimeout
+    End Sub
+    Public Sub LogDebug(ByVal strMessage As String, ByVal strDetails As String) Implements IDeviceLog.LogDebug
     End Sub
 End Class

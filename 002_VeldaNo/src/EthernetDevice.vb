@@ -69,7 +69,7 @@ Public Class EthernetDevice
         m_ewcClient.Timeout = m_intDocumentTimeout
         Dim abytData As Byte()
         Try
-            abytData = DoExcellaData("/excella?DeviceScan", Encoding.ASCII.GetBytes(SaveXML(xdOptions) & " "))
+            abytData = DoExcellaData("/excella?DeviceScan", Encoding.UTF8.GetBytes(SaveXML(xdOptions) & " "))
         Finally
             m_ewcClient.Timeout = m_intDriverTimeout
         End Try

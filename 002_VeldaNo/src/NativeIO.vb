@@ -95,9 +95,11 @@ Friend Class NativeIO
                     End If
 
                     ' 0 is WAIT_OBJECT_0. On a timeout or a failed wait, the pending read is
-                    ' cancelled before the buffer is unpinned in Finally.
+                    ' cancelled, and waited for until it ends, before the buffer is unpinned in
+                    ' Finally.
                     If WaitForSingleObject(m_hEventRead, intTimeout) <> 0 Then
                         CancelIoEx(m_hDevice, m_oOverlapRead)
+                        GetOverlappedResult(m_hDevice, m_oOverlapRead, intReceived, True)
                         Throw New TimeoutException("Timed out reading from device")
                     End If
 
@@ -151,6 +153,7 @@ Friend Class NativeIO
 
                     If WaitForSingleObject(m_hEventWrite, CUInt(intTimeout)) <> 0 Then
                         CancelIoEx(m_hDevice, m_oOverlapWrite)
+                        GetOverlappedResult(m_hDevice, m_oOverlapWrite, intSent, True)
                         Throw New TimeoutException("Timed out writing to device.")
                     End If
 
@@ -216,6 +219,7 @@ Friend Class NativeIO
 
                     If WaitForSingleObject(m_hEventIoctl, CUInt(intTimeout)) <> 0 Then
                         CancelIoEx(m_hDevice, m_oOverlapIoctl)
+                        GetOverlappedResult(m_hDevice, m_oOverlapIoctl, intReceivedSize, True)
                         Throw New TimeoutException("Timed out communicating with device.")
                     End If
 

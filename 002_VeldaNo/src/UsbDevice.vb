@@ -78,10 +78,14 @@ Public Class UsbDevice
         m_intDocumentTimeout = options.Process.DocumentFeedTimeout + m_intDriverTimeout
         m_eucComms.ReadTimeout = CInt(options.Process.DocumentFeedTimeout + m_intDriverTimeout)
 
-        Dim xdResult As XmlDocument = DoExcellaXml("/excella?DeviceScan", xdOptions)
+        Dim xdResult As XmlDocument
+        Try
+            xdResult = DoExcellaXml("/excella?DeviceScan", xdOptions)
+        Finally
+            ' Back to the short timeout for the commands that follow, whatever the scan's outcome.
+            m_eucComms.ReadTimeout = m_intDriverTimeout
+        End Try
         If xdResult Is Nothing Then Return Nothing
-        ' Back to the short timeout for the commands that follow.
-        m_eucComms.ReadTimeout = m_intDriverTimeout
         Return New ProcessResult(xdResult.DocumentElement)
     End Function
     Public Overrides Function DownloadImage(ByVal intImageIndex As Integer, ByVal prResult As ProcessResult) As Byte()
@@ -217,14 +221,14 @@ Public Class UsbDevice
         DoExcellaDataNoResponse(strCommandUri)
     End Sub
     Private Function DoExcellaString(ByVal strCommandUri As String, ByVal strDocument As String) As String
-        ' ASCII encoding turns any non-ASCII character in the document into "?".
-        Dim abytDocument As Byte() = Encoding.ASCII.GetBytes(strDocument)
+        ' The document is sent as UTF-8, the encoding its XML declaration names.
+        Dim abytDocument As Byte() = Encoding.UTF8.GetBytes(strDocument)
         Dim abytData As Byte() = DoExcellaData(strCommandUri, abytDocument)
         If abytData Is Nothing Then Return Nothing
         Return Encoding.ASCII.GetString(abytData)
     End Function
     Private Sub DoExcellaStringNoResponse(ByVal strCommandUri As String, ByVal strDocument As String)
-        Dim abytDocument As Byte() = Encoding.ASCII.GetBytes(strDocument)
+        Dim abytDocument As Byte() = Encoding.UTF8.GetBytes(strDocument)
         DoExcellaDataNoResponse(strCommandUri, abytDocument)
     End Sub
     Private Function DoExcellaData(ByVal strCommandUri As String) As Byte()

@@ -48,7 +48,7 @@ Friend Module modHelpers
       ' document would be missing.
       xwWriter.Flush()
 
-      ' GetString decodes as ASCII, so only ASCII text comes through unchanged.
+      ' GetString decodes as UTF-8, the encoding the writer declares, so no text is lost.
       Return GetString(ms.ToArray)
     End Using
   End Function
@@ -454,8 +454,8 @@ Friend Module modHelpers
       Array.Copy(abytInput, abytNoPreamble, abytInput.Length)
     End If
 
-    ' Bytes above 127 cannot be represented in ASCII and decode as "?".
-    Return System.Text.Encoding.ASCII.GetString(abytNoPreamble)
+    ' Decoded as UTF-8, the encoding SaveXML writes and declares.
+    Return System.Text.Encoding.UTF8.GetString(abytNoPreamble)
   End Function
 
 End Module
