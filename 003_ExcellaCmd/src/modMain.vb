@@ -224,13 +224,18 @@ Module modMain
 		Dim prgMutexGlobal As New Mutex(False, "Global\ExcellaWedge")
 		Dim prgMutexLocal As New Mutex(False, "Local\ExcellaWedge")
 
-		' Polls both mutexes with a zero timeout every 100 ms and stops only once both can be
-		' taken, meaning the wedge no longer holds either. There is no time limit, so this waits
-		' indefinitely while the wedge keeps running.
-		Do While prgMutexGlobal.WaitOne(TimeSpan.Zero, True) = False OrElse prgMutexLocal.WaitOne(TimeSpan.Zero, True) = False
+		' Polls each mutex in turn with a zero timeout every 100 ms and stops only once both have
+		' been taken, meaning the wedge no longer holds either. There is no time limit, so this
+		' waits indefinitely while the wedge keeps running. Each is taken once and released again.
+		Do While prgMutexGlobal.WaitOne(TimeSpan.Zero, True) = False
+			Thread.Sleep(100)
+		Loop
+		Do While prgMutexLocal.WaitOne(TimeSpan.Zero, True) = False
 			Thread.Sleep(100)
 		Loop
 		
+		prgMutexGlobal.ReleaseMutex
+		prgMutexLocal.ReleaseMutex
 		prgMutexGlobal.Close
 		prgMutexLocal.Close
 		
