@@ -120,7 +120,7 @@ Public Class MsrIdTests
     <InlineData("True,True,True", "False,True,True,True,True,False,True,True,False,0", "0,0", "5123456789012346^BROWN/BOB^25121015123456789012346=25121010123456789[ETX][CR]")>
     <InlineData("True,True,True", "True,True,True,True,True,True,True,False,False,0", "0,0", "[STX]5123456789012346[ETX][CR]")>
     <InlineData("True,True,True", "True,False,True,True,True,False,False,False,False,0", "6,4", "678901")>
-    <InlineData("True,True,True", "True,True,True,True,True,False,False,False,True,2", "0,0", "5123456789012[TAB][TAB]34[CR]")>
+    <InlineData("True,True,True", "True,True,True,True,True,False,False,False,True,2", "0,0", "5123456789012[TAB][TAB]346[CR]")>
     Public Sub SwipeIsTypedPerTheFormatOptions(ByVal strTracks As String, ByVal strOptions As String, ByVal strTrims As String, ByVal strExpected As String)
         LoadMSRFormat(strTracks, strOptions, strTrims)
         Dim strPan As String = Nothing, strTrack1 As String = Nothing, strTrack2 As String = Nothing, strTrack3 As String = Nothing

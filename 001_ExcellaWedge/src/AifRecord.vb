@@ -256,7 +256,7 @@ Public Class AifRecord
 
         Using bsImage As New System.IO.MemoryStream()
             bBitmap.Save(bsImage, iceEncoder, iCodecParams)
-            Return bsImage.GetBuffer()
+            Return bsImage.ToArray()
         End Using
 
     End Function

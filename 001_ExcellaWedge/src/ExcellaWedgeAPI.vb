@@ -13,7 +13,11 @@ Public Class ExcellaWedgeAPI
 
     Friend Shared Sub InitializeAPI()
 
-        m_iscChannel = New IpcServerChannel("ExcellaWedge")
+        ' Only processes of the user who runs the wedge may connect.
+        Dim htProperties As New Hashtable()
+        htProperties("portName") = "ExcellaWedge"
+        htProperties("authorizedGroup") = Security.Principal.WindowsIdentity.GetCurrent().Name
+        m_iscChannel = New IpcServerChannel(htProperties, Nothing)
         ChannelServices.RegisterChannel(m_iscChannel, False)
 
         RemotingConfiguration.RegisterWellKnownServiceType(GetType(ExcellaWedgeAPI), "API", WellKnownObjectMode.Singleton)
@@ -93,6 +97,7 @@ Public Class ExcellaWedgeAPI
     Private Sub DoUploadConfiguration(strConfigText As String, strChequeFormatText As String, strMsrFormatText As String)
 
         'Reconstruct the config from text
+        Dim strMsrFormatPath As String
         Dim xmlConfig As New Xml.XmlDocument()
         xmlConfig.XmlResolver = Nothing
         xmlConfig.LoadXml(strConfigText)
@@ -101,10 +106,11 @@ Public Class ExcellaWedgeAPI
             xmlConfig.Save(mstrStream)
             mstrStream.Position = 0
             Dim xmlSerializer As New XmlSerializer(GetType(clsSettings))
-            Settings = xmlSerializer.Deserialize(mstrStream)
+            Dim stsUploaded As clsSettings = xmlSerializer.Deserialize(mstrStream)
+            ' The MSR format path is checked before the settings are replaced.
+            strMsrFormatPath = GetPathInFolder(clsGlobal.g_strPredefinedMSRFormatPath, stsUploaded.MsrOutputFormatFile)
+            Settings = stsUploaded
         End Using
-
-        Dim strMsrFormatPath As String = GetPathInFolder(clsGlobal.g_strPredefinedMSRFormatPath, Settings.MsrOutputFormatFile)
 
         'If any deivce is connected change the timeout
         If g_objMain.m_pProcessor.Device IsNot Nothing Then g_objMain.m_pProcessor.Device.DriverTimeout = Settings.DriverTimeout

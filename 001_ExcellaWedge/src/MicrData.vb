@@ -205,7 +205,7 @@ Public Class MicrData
     Get
       Dim pdblValue As Decimal
       ' if amount length cannot be parsed or amount length is 0 (ex. after removing blank spaces)
-      If (Me.m_strAmount IsNot Nothing) AndAlso (Me.m_strAmount.Length > 0) AndAlso Decimal.TryParse(Me.m_strAmount, pdblValue) Then
+      If (Me.m_strAmount IsNot Nothing) AndAlso (Me.AmountClean.Length > 0) AndAlso Decimal.TryParse(Me.AmountClean, pdblValue) Then
         Return pdblValue / 100@
       Else
         Return 0@

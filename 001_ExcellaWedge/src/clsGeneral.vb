@@ -124,6 +124,9 @@ Friend Class clsGeneral
                         clsGlobal.g_objMSR.CardNumberTrimStart = ConvertToInteger(strFileIO(0))
                         clsGlobal.g_objMSR.CardNumberTrimEnd = ConvertToInteger(strFileIO(1))
                     End If
+                Else
+                    ' Lines after the fifth are read and not used.
+                    isrFileReader.ReadLine()
                 End If
 
                 intLineNumber += 1

@@ -44,7 +44,8 @@ Friend Class clsProcessor
 
   Public Sub ReopenDevice()
     m_blnLicenseFail = False
-    If m_dDevice IsNot Nothing Then
+    ' An open device may be in use by the process thread, which closes it itself when it sees the flag.
+    If m_dDevice IsNot Nothing AndAlso Not m_dDevice.IsOpen Then
       CloseDevice()
       RaiseEvent StatusUpdated(Me, New StatusUpdatedEventArgs("Waiting for device", m_dDevice))
     End If
@@ -88,12 +89,14 @@ Friend Class clsProcessor
               Catch ex As Threading.ThreadAbortException
                 Throw
               Catch ex As VeldaNo.ExcellaException
+                Log.WriteException("ProcessThread_Open", ex)
                 If m_dDevice IsNot Nothing Then
                   Log.Write(Log.LogLevel.Verbose, "Close device")
                   CloseDevice()
                   RaiseEvent StatusUpdated(Me, New StatusUpdatedEventArgs("Waiting for device", m_dDevice))
                 End If
               Catch ex As Exception
+                Log.WriteException("ProcessThread_Open", ex)
                 If m_dDevice IsNot Nothing Then
                   Log.Write(Log.LogLevel.Verbose, "Close device")
                   CloseDevice()
@@ -271,7 +274,12 @@ Friend Class clsProcessor
         d = VeldaNo.Device.CreateUsbDevice(strDeviceName)
         d.DriverTimeout = CUInt(Settings.DriverTimeout)
 
-        d.OpenDevice()
+        Try
+          d.OpenDevice()
+        Catch
+          d.Dispose()
+          Throw
+        End Try
       End If
 
     ElseIf Settings.ConnectionType = "Network" And

@@ -326,7 +326,8 @@ Public Class clsSettings
     Public Shared ReadOnly Property ConfiguredDevices() As clsConfiguredDeviceCollection
         Get
             ' Loaded once per process and then cached. A missing or unreadable file gives an
-            ' empty collection, and a later change of mode does not reload it.
+            ' empty collection (not cached while the file is there but locked or not readable),
+            ' and a later change of mode does not reload it.
             If m_lstConfiguredDevices Is Nothing Then
                 Dim strFile As String = System.IO.Path.Combine(SettingsFolder, "configureddevices.xml")
                 Try
@@ -335,6 +336,11 @@ Public Class clsSettings
                         m_lstConfiguredDevices = DirectCast(xmlSerial.Deserialize(objFS), clsConfiguredDeviceCollection)
                         objFS.Close()
                     End Using
+                Catch ex As Exception When IO.File.Exists(strFile) AndAlso (TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException)
+                    ' Locked or not readable now: an empty collection, not cached, so no save
+                    ' writes it over the shared file and the next access reads the file again.
+                    Log.WriteException("ConfiguredDevices", ex)
+                    Return New clsConfiguredDeviceCollection()
                 Catch ex As Exception
                     m_lstConfiguredDevices = New clsConfiguredDeviceCollection()
                 End Try

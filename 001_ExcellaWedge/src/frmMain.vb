@@ -161,8 +161,8 @@ Friend Class frmMain
                     m_pProcessor.ReopenDevice()
                 End If
             End If
-        Catch
-
+        Catch ex As Exception
+            Log.WriteException("UsbEventArrived", ex)
         End Try
     End Sub
 
@@ -294,7 +294,7 @@ Friend Class frmMain
             'against one of the system command values.)
             ' SC_MINIMIZE = &HF020
 
-            If m.WParam.ToInt32 = (&HF020 And &HFFF0) Then
+            If (m.WParam.ToInt32 And &HFFF0) = &HF020 Then
                 ' Returning without calling the base swallows the minimise, so the window hides to
                 ' the tray instead of minimising.
                 Me.Visible = False

@@ -104,9 +104,8 @@ Partial Friend Class frmSettings
             Me.cboPredefinedFormats.Items.Clear()
             'Get all predefined formats in a directory
             di = New DirectoryInfo(clsGlobal.g_strPredefinedFormatPath)
-            ' No search pattern is given, so every file in the folder is visited, whatever its
-            ' extension.
-            files = di.GetFiles()
+            ' Only format files (.imagesafe) are listed.
+            files = di.GetFiles("*.imagesafe")
             ' Capacity is the file count, and at most one name is added per file.
             filesArray = New ArrayList(files.Length)
 
@@ -155,6 +154,7 @@ Partial Friend Class frmSettings
             End If
 
         Catch ex As Exception
+            Log.WriteException("GetPredefinedFormats", ex)
         End Try
     End Sub
 

@@ -42,8 +42,8 @@ Partial Friend Class frmSettings
             End If
             m_intCheqNoIndexInFormatString = clsGlobal.g_strFinalFormat.IndexOf(clsGlobal.g_strChequeNoFormat)
             If m_intCheqNoIndexInFormatString > -1 Then
-                ' The separator after the token goes only when the token is not last.
-                If m_intCheqNoIndexInFormatString + clsGlobal.g_strChequeNoFormat.Length >= clsGlobal.g_strFinalFormat.Length Then
+                ' The separator after the token goes only when a space follows the token.
+                If m_intCheqNoIndexInFormatString + clsGlobal.g_strChequeNoFormat.Length >= clsGlobal.g_strFinalFormat.Length OrElse clsGlobal.g_strFinalFormat.Chars(m_intCheqNoIndexInFormatString + clsGlobal.g_strChequeNoFormat.Length) <> " "c Then
                     clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intCheqNoIndexInFormatString, clsGlobal.g_strChequeNoFormat.Length)
                 Else
                     clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intCheqNoIndexInFormatString, clsGlobal.g_strChequeNoFormat.Length + 1)
@@ -89,7 +89,7 @@ Partial Friend Class frmSettings
             End If
             m_intBSBIndexInFormatString = clsGlobal.g_strFinalFormat.IndexOf(clsGlobal.g_strBSBFormat)
             If m_intBSBIndexInFormatString > -1 Then
-                If m_intBSBIndexInFormatString + clsGlobal.g_strBSBFormat.Length >= clsGlobal.g_strFinalFormat.Length Then
+                If m_intBSBIndexInFormatString + clsGlobal.g_strBSBFormat.Length >= clsGlobal.g_strFinalFormat.Length OrElse clsGlobal.g_strFinalFormat.Chars(m_intBSBIndexInFormatString + clsGlobal.g_strBSBFormat.Length) <> " "c Then
                     clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intBSBIndexInFormatString, clsGlobal.g_strBSBFormat.Length)
                 Else
                     clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intBSBIndexInFormatString, clsGlobal.g_strBSBFormat.Length + 1)
@@ -145,12 +145,12 @@ Partial Friend Class frmSettings
             End If
             m_intAccNoIndexInFormatString = clsGlobal.g_strFinalFormat.IndexOf(clsGlobal.g_strAccNoFormat) ' To initialize the flag
             If m_intAccNoIndexInFormatString > -1 Then ' Indicates Account Number has been set in the user defined output structure
-                ' The separator after the token is removed only when a character follows the
+                ' The separator after the token is removed only when a space follows the
                 ' token. Removing Length + 1 at the end would run past the string and make Remove
                 ' throw. For "<CHEQNO> <ACCNO>" the token sits at 9, and 9 + 7 = 16 equals the
                 ' length, so only 7 characters go and Trim drops the space left behind. For
                 ' "<ACCNO> <BSB>" it sits at 0, so 8 characters go and "<BSB>" remains.
-                If m_intAccNoIndexInFormatString + clsGlobal.g_strAccNoFormat.Length >= clsGlobal.g_strFinalFormat.Length Then
+                If m_intAccNoIndexInFormatString + clsGlobal.g_strAccNoFormat.Length >= clsGlobal.g_strFinalFormat.Length OrElse clsGlobal.g_strFinalFormat.Chars(m_intAccNoIndexInFormatString + clsGlobal.g_strAccNoFormat.Length) <> " "c Then
                     clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intAccNoIndexInFormatString, clsGlobal.g_strAccNoFormat.Length)
                 Else
                     clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intAccNoIndexInFormatString, clsGlobal.g_strAccNoFormat.Length + 1)
@@ -204,8 +204,8 @@ Partial Friend Class frmSettings
             m_intValueIndexInFormatString = clsGlobal.g_strFinalFormat.IndexOf(clsGlobal.g_strValueFormat) ' To initialize the flag
             If m_intValueIndexInFormatString > -1 Then ' Indicates Value has been set in the user defined output structure
                 ' This uses the same bounds rule as the account number branch: the trailing
-                ' separator goes only when the token is not last.
-                If m_intValueIndexInFormatString + clsGlobal.g_strValueFormat.Length >= clsGlobal.g_strFinalFormat.Length Then
+                ' separator goes only when a space follows the token.
+                If m_intValueIndexInFormatString + clsGlobal.g_strValueFormat.Length >= clsGlobal.g_strFinalFormat.Length OrElse clsGlobal.g_strFinalFormat.Chars(m_intValueIndexInFormatString + clsGlobal.g_strValueFormat.Length) <> " "c Then
                     clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intValueIndexInFormatString, clsGlobal.g_strValueFormat.Length)
                 Else
                     clsGlobal.g_strFinalFormat = clsGlobal.g_strFinalFormat.Remove(m_intValueIndexInFormatString, clsGlobal.g_strValueFormat.Length + 1)
@@ -490,7 +490,7 @@ Partial Friend Class frmSettings
             Dim arrF As FileInfo() 'Create an array of FileInfo objects;
             Dim ItemList As ArrayList 'create an arraylist to populate the combo box
 
-            arrF = objD.GetFiles() 'Return a list of the files in the folder
+            arrF = objD.GetFiles("*.imagesafe") 'Return a list of the format files in the folder
             ' Populate the arraylist with files excluding all the files that are not required
 
             ItemList = New ArrayList(CInt(arrF.Length))
@@ -508,7 +508,7 @@ Partial Friend Class frmSettings
                     Continue For
                 Else
                     ' Replace removes ".imagesafe" wherever it occurs, and the selection handler
-                    ' adds it back. Every file in the folder is listed, whatever its extension.
+                    ' adds it back.
                     ItemList.Add(objF.Name.Replace(".imagesafe", ""))
                 End If
             Next

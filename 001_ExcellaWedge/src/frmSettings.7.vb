@@ -232,6 +232,7 @@ Partial Friend Class frmSettings
 			If (myStream IsNot Nothing) Then
 				myStream.Close()
 			End If
+			MsgBox("Could not add the custom design: " & ex.Message, vbCritical, "Add New Custom Design")
 		End Try
 	End Sub
 	''' <summary>
@@ -269,6 +270,7 @@ Partial Friend Class frmSettings
 			If (myStream IsNot Nothing) Then
 				myStream.Close()
 			End If
+			MsgBox("Could not add the MSR custom design: " & ex.Message, vbCritical, "Add New Custom Design")
 		End Try
 	End Sub
 #End Region
@@ -583,14 +585,14 @@ Partial Friend Class frmSettings
 		chkChequePrintingFrontCheque.Checked = Settings.ChequePrintingFrontOnCheque
 		chkChequePrintingFrontImage.Checked = Settings.ChequePrintingFrontOnImage
 		' The combo holds six entries: Normal, Bold and Wide, then the same three in the large
-		' size. For example, a large Bold setting gives 3 + 1 = 4. An unknown style makes IndexOf
-		' return -1, which gives 2 when large or -1 when not.
-		cmbChequePrintingFrontFont.SelectedIndex = IIf(Settings.ChequePrintingFrontLarge, 3, 0) + Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingFrontStyle)
+		' size. For example, a large Bold setting gives 3 + 1 = 4. An unknown style is taken as
+		' Normal.
+		cmbChequePrintingFrontFont.SelectedIndex = IIf(Settings.ChequePrintingFrontLarge, 3, 0) + Math.Max(0, Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingFrontStyle))
 
 		txtChequePrintingBackText.Text = Settings.ChequePrintingBackText
 		chkChequePrintingBackCheque.Checked = Settings.ChequePrintingBackOnCheque
 		chkChequePrintingBackImage.Checked = Settings.ChequePrintingBackOnImage
-		cmbChequePrintingBackFont.SelectedIndex = IIf(Settings.ChequePrintingBackLarge, 3, 0) + Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingBackStyle)
+		cmbChequePrintingBackFont.SelectedIndex = IIf(Settings.ChequePrintingBackLarge, 3, 0) + Math.Max(0, Array.IndexOf(New String() {"Normal", "Bold", "Wide"}, Settings.ChequePrintingBackStyle))
 
 		cmbChequePrintingDateFormat.Text = Settings.ChequePrintingDateFormat
 		cmbChequePrintingTimeFormat.Text = Settings.ChequePrintingTimeFormat

@@ -88,8 +88,9 @@ Public Class IPCEvent
 
 
     ''' <summary>
-    ''' Only the wait thread is stopped; Dispose(False) does nothing. A handler still running after
-    ''' the one-second join is left to finish on its own.
+    ''' The wait thread is stopped and, once it has ended, both handles are closed; Dispose(False)
+    ''' does nothing. A handler still running after the one-second join is left to finish on its
+    ''' own, and the handles stay open for its thread.
     ''' </summary>
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If m_blnDisposed = False Then
@@ -97,7 +98,10 @@ Public Class IPCEvent
                 m_mreThreadExit.Set()
 
                 'Give the thread up to a second to close
-                m_tWaitThread.Join(1000)
+                If m_tWaitThread.Join(1000) Then
+                    m_ewhWaitHandle.Close()
+                    m_mreThreadExit.Close()
+                End If
             End If
         End If
 

@@ -15,7 +15,7 @@ Module modCsv
 
         ' Disposing the reader at the end also closes sStream.
         Using srStream As New StreamReader(sStream)
-            If blnContainsHeader Then
+            If blnContainsHeader AndAlso Not srStream.EndOfStream Then
                 strHeaderLine = srStream.ReadLine()
                 lstHeaderFields = ParseCsvLine(strLine:=strHeaderLine)
                 For Each strField In lstHeaderFields
@@ -24,13 +24,17 @@ Module modCsv
                     dtReturn.Columns.Add(New DataColumn(strField, GetType(String)))
                 Next
             Else
-                ' Without a header, columns come only from the padding below.
+                ' Without a header, or with an empty stream, columns come only from the padding below.
                 lstHeaderFields = New List(Of String)
             End If
 
-            ' Each physical line is one record, so a quoted field cannot span lines.
+            ' Each line is one record, but a quoted field may hold line breaks: while the quotes
+            ' are open at the end of a line, the next line belongs to the same record.
             Do Until srStream.EndOfStream
                 Dim strLine As String = srStream.ReadLine
+                Do While strLine.Count(Function(c) c = """"c) Mod 2 = 1 AndAlso Not srStream.EndOfStream
+                    strLine &= vbCrLf & srStream.ReadLine
+                Loop
                 If strLine.Length > 0 Then
                     Dim lstFields As List(Of String) = ParseCsvLine(strLine:=strLine)
                     If lstFields.Count > lstHeaderFields.Count Then
@@ -113,8 +117,8 @@ Module modCsv
             strReturn = strReturn.Replace("""", """""")
         End If
 
-        ' Quote it if there are any internal commas
-        If strData.Contains(",") Then
+        ' Quote it if there are any internal commas or line breaks
+        If strData.Contains(",") OrElse strData.Contains(vbCr) OrElse strData.Contains(vbLf) Then
             blnQuote = True
         End If
 

@@ -44,7 +44,7 @@ Module modDataOutput
                         End If
                     Next
                     If g_objMSR.SplitPan AndAlso strPanCardNum.Length = 16 Then
-                        strPanCardNum = strPanCardNum.Substring(0, 13) + New String(ControlChars.Tab, g_objMSR.SplitPanTabs) + strPanCardNum.Substring(13, 2)
+                        strPanCardNum = strPanCardNum.Substring(0, 13) + New String(ControlChars.Tab, g_objMSR.SplitPanTabs) + strPanCardNum.Substring(13, 3)
                     End If
                 Else
                     strPanCardNum = "" 'remove invalid card number format

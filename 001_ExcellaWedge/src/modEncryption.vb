@@ -89,41 +89,44 @@ Module modEncryption
         End Try
     End Function
 
+    'RSA crypto service provider with the default key length, one key pair for both RSA functions.
+    Private mRSA As New RSACryptoServiceProvider()
+
     Public Function RSAEncrypt(ByVal strData As String) As String
         Try
-            Dim mByteConverter As New ASCIIEncoding()
+            Dim mByteConverter As New UTF8Encoding()
 
             Dim plainData() As Byte = mByteConverter.GetBytes(strData)
 
-            'Create an RSA crypto service provider with the default key length.
-            Dim RSACrypto As New RSACryptoServiceProvider()
+            Dim RSACrypto As RSACryptoServiceProvider = mRSA
 
             Dim cipherData() As Byte = _
             RSACrypto.Encrypt(plainData, False)
-            'Take the encrypted data and convert it to a string...
-            Dim ciphermsg As String = mByteConverter.GetString(cipherData)
+            'Take the encrypted data and convert it to a base 64 string...
+            Dim ciphermsg As String = Convert.ToBase64String(cipherData)
+            Return ciphermsg
 
         Catch Fail As Exception
         End Try
-        Return strData
+        Return ""
     End Function
 
     Public Function RSADecrypt(ByVal strData As String) As String
         Try
-            Dim mByteConverter As New ASCIIEncoding()
+            Dim mByteConverter As New UTF8Encoding()
 
-            Dim cipherData() As Byte = mByteConverter.GetBytes(strData)
+            Dim cipherData() As Byte = Convert.FromBase64String(strData)
 
-            'Create an RSA crypto service provider with the default key length.
-            Dim RSACrypto As New RSACryptoServiceProvider()
+            Dim RSACrypto As RSACryptoServiceProvider = mRSA
 
             Dim plainData() As Byte = _
             RSACrypto.Decrypt(cipherData, False)
             'Take the decrypted data and convert it to a string...
             Dim plainmsg As String = mByteConverter.GetString(plainData)
+            Return plainmsg
 
         Catch Fail As Exception
         End Try
-        Return strData
+        Return ""
     End Function
 End Module

@@ -48,10 +48,7 @@ Module modScanning
 
             'Process result
             If prResult.CommandStatus.ReturnCode = 0 Then
-                ' The counter is saved before processing, so it stays advanced even if later
-                ' processing throws.
-                Settings.ScanNumber += 1
-                Settings.SaveSettings()
+                ' ProcessScannedImage advances the scan number, once for each result.
                 ProcessScannedImage(dDevice, dpProcess, prResult, "CHECK", dtStart, blnExpress, dDevice.DeviceSerial)
             End If
         Catch ex2 As Threading.ThreadAbortException
@@ -105,8 +102,6 @@ Module modScanning
 
                 'Process result
                 If prResult.CommandStatus.ReturnCode = 0 Then
-                    Settings.ScanNumber += 1
-                    Settings.SaveSettings()
                     intScanCount += 1
                     ProcessScannedImage(dDevice, dpProcess, prResult, "CHECK", dtStart, blnExpress, dDevice.DeviceSerial)
                 End If
@@ -150,8 +145,6 @@ Module modScanning
 
             'Process result
             If prResult.CommandStatus.ReturnCode = 0 Then
-                Settings.ScanNumber += 1
-                Settings.SaveSettings()
                 ProcessScannedImage(dDevice, dpProcess, prResult, "IDCARD", dtStart, False, dDevice.DeviceSerial)
             End If
         Catch ex2 As Threading.ThreadAbortException
@@ -353,12 +346,12 @@ Module modScanning
                 'Use currently active feeder in case of newer model scanners that can have documents loaded and scanned automatically
                 'e.g. manual feeder document should override auto feeder documents
                 If dsStatus.ManualFeeder = VeldaNo.FeederState.DocumentPresent Then PerformChequeManualScan(dDevice, dsStatus.ExpressEnabled)
-                ' Status is re-read after each batch. If a batch ends while documents are still
-                ' loaded, for example after a failed document, another batch starts.
-                While dsStatus.AutoFeeder = VeldaNo.FeederState.DocumentPresent
+                ' Status is re-read after the batch. If it ends while documents are still loaded,
+                ' for example after a failed document, the next call starts another batch.
+                If dsStatus.AutoFeeder = VeldaNo.FeederState.DocumentPresent Then
                     PerformChequeAutoScan(dDevice, dsStatus.ExpressEnabled)
                     dsStatus = dDevice.ReadDeviceStatus()
-                End While
+                End If
                 ' The ID card feeder is checked only after the auto feeder is no longer DocumentPresent.
                 If dsStatus.IDFeeder = VeldaNo.FeederState.DocumentPresent Then PerformIDCardScan(dDevice)
 
