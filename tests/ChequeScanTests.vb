@@ -15,29 +15,58 @@ Public Class ChequeScanTests
         m_sisStub = sisStub
     End Sub
 
-    <Fact>
-    Public Sub ChequeIsScannedTypedAndSaved()
+    ''' <summary>
+    ''' EXCELLASTX scans in ALL mode; the first EXCELLA has none, so its autofeeder is polled. Either
+    ''' way the cheque takes one scan number.
+    ''' </summary>
+    <Theory>
+    <InlineData("EXCELLASTX")>
+    <InlineData("EXCELLA")>
+    Public Sub ChequeIsScannedTypedAndSaved(ByVal strMachine As String)
         Dim strFolder As String = Path.Combine(Path.GetTempPath, "cheques-" & Guid.NewGuid.ToString("N"))
         Dim strTyped As String = Path.Combine(strFolder, "typed.txt")
         Dim stsOld As clsSettings = modGeneral.Settings
+        ' A cheque number of each machine's own, so the second is no duplicate of the first.
+        Dim strCheque As String = "0001" & strMachine.Length.ToString("00")
         Directory.CreateDirectory(strFolder)
         modGeneral.Settings = New clsSettings With {.ImagePreviewEnabled = False, .ChequeSavePath = strFolder, .ChequeSaveAddDate = False, .ChequeSaveAddTime = False}
         Environment.SetEnvironmentVariable("EXCELLA_TYPED_FILE", strTyped)
         Try
             ChequeRules.LoadFormat("<CHEQNO><9> <BSB><9> <ACCNO><13>", "<BSB>,999,False,0,32,-1,True,False,False,False,False,32,32,False,45,<9>")
-            m_sisStub.Drop("t1.chq", "U000123U 062-000T 12345678U 13 /0000012500/")
-            Using dDevice As Device = Device.CreateEthernetDevice(m_sisStub.Address)
+            Using sisStub As New ScannerStandIn(strMachine), dDevice As Device = Device.CreateEthernetDevice(sisStub.Address)
+                sisStub.Drop("t1.chq", "U" & strCheque & "U 062-000T 12345678U 13 /0000012500/")
                 dDevice.DriverTimeout = 5000
                 dDevice.OpenDevice()
                 modScanning.GetScanData(dDevice)
             End Using
 
-            Assert.Equal("000123" & vbTab & "062000" & vbTab & "12345678" & vbCr, File.ReadAllText(strTyped))
-            Assert.True(File.Exists(Path.Combine(strFolder, "Cheque_000123_062000_12345678_FRONT.jpg")))
-            Assert.True(File.Exists(Path.Combine(strFolder, "Cheque_000123_062000_12345678_BACK.jpg")))
+            Assert.Equal(strCheque & vbTab & "062000" & vbTab & "12345678" & vbCr, File.ReadAllText(strTyped))
+            Assert.Equal(1, modGeneral.Settings.ScanNumber)
+            Assert.True(File.Exists(Path.Combine(strFolder, "Cheque_" & strCheque & "_062000_12345678_FRONT.jpg")))
+            Assert.True(File.Exists(Path.Combine(strFolder, "Cheque_" & strCheque & "_062000_12345678_BACK.jpg")))
         Finally
             modGeneral.Settings = stsOld
             Directory.Delete(strFolder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A polled autofeed batch that fails (here on an unknown print style) while the cheque stays
+    ''' in the feeder ends the call, so the device thread can go on to its other work.
+    ''' </summary>
+    <Fact>
+    Public Sub FailingAutofeedBatchEndsTheCall()
+        Dim stsOld As clsSettings = modGeneral.Settings
+        modGeneral.Settings = New clsSettings With {.ChequePrintingFrontStyle = "bold"}
+        Try
+            Using sisStub As New ScannerStandIn("EXCELLA"), dDevice As Device = Device.CreateEthernetDevice(sisStub.Address)
+                sisStub.Drop("f1.chq", "U000123U 062-000T 12345678U 13 /0000012500/")
+                dDevice.DriverTimeout = 5000
+                dDevice.OpenDevice()
+                Assert.True(Threading.Tasks.Task.Run(Sub() modScanning.GetScanData(dDevice)).Wait(20000))
+            End Using
+        Finally
+            modGeneral.Settings = stsOld
         End Try
     End Sub
 

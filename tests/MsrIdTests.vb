@@ -41,6 +41,15 @@ Public Class MsrIdTests
         File.Delete(strFile)
     End Sub
 
+    <Fact>
+    Public Sub MSRFormatWithLinesAfterTheFifthLoads()
+        Dim strFile As String = Path.GetTempFileName
+        File.WriteAllLines(strFile, {"Track1,Track2,Track3", "True,False,False", "Options", "True,False,False,False,False,False,False,False,False,0", "0,0", ""})
+        Assert.True(Threading.Tasks.Task.Run(Sub() clsGeneral.LoadMSRFormat(strFile)).Wait(10000))
+        File.Delete(strFile)
+        Assert.True(clsGlobal.g_objMSR.IsReadCardNumOnly)
+    End Sub
+
     Private Function Typed() As String
         Return If(File.Exists(m_strTyped), File.ReadAllText(m_strTyped), "")
     End Function
@@ -86,6 +95,7 @@ Public Class MsrIdTests
             Assert.Equal(Drawing.Imaging.ImageFormat.Png, imgFront.RawFormat)
         End Using
         Assert.Equal("", Typed)
+        Assert.Equal(1, Settings.ScanNumber)
     End Sub
 
     <Theory>

@@ -133,6 +133,7 @@ Public Class SettingsFormTests
     <InlineData("Format.imagesafe", "<CHEQNO> <BSB> <ACCNO> <VALUE>", "", "chkValueEdit btnDownValue chkBSBEdit btnDownBSB btnUpValue", "<CHEQNO> <ACCNO> <BSB> <VALUE>")>
     <InlineData("Format.imagesafe", "<CHEQNO> <BSB><9> <VALUE>", "", "chkBSB", "<CHEQNO> <VALUE>")>
     <InlineData("Format.imagesafe", "<CHEQNO> <BSB> <VALUE>", "", "chkCheqNo chkCheqNo chkBSB chkBSB", "<VALUE> <CHEQNO> <BSB>")>
+    <InlineData("Format.imagesafe", "<ACCNO><VALUE> <BSB>", "", "chkValueEdit btnAddETX chkAccNo", "<3> <BSB>")>
     <InlineData("0000.imagesafe", "<everything>", "", "radPrefixFinal btnAddSTX btnAddTAB btnAddCR btnRemoveSTX btnRemoveTAB", "<13><everything>")>
     <InlineData("0000.imagesafe", "<everything>", "", "btnAddETX btnAddCRLF btnRemoveETX", "<everything><13><10>")>
     Public Sub FormatButtonsChangeTheFinalFormat(ByVal strFile As String, ByVal strFormat As String, ByVal strDelimeter As String, ByVal strClicks As String, ByVal strExpected As String)
@@ -246,6 +247,21 @@ Public Class SettingsFormTests
             Assert.True(frm.rbConnectionTypeNamed.Checked)
             Assert.Equal("Teller 1", CType(frm.cmbConnectionTypeNamed.SelectedItem, clsConfiguredDevice).Name)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' A devices file that another user holds locked gives no devices for now, and is read again
+    ''' once it is free rather than being kept as empty (and saved over).
+    ''' </summary>
+    <Fact>
+    Public Sub LockedDevicesFileIsReadAgainOnceFree()
+        clsSettings.ConfiguredDevices.Add(New clsConfiguredDevice("Teller 2", "127.0.0.1"))
+        clsSettings.SaveConfiguredDevices()
+        GetType(clsSettings).GetField("m_lstConfiguredDevices", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Using fsLock As New FileStream(Path.Combine(clsSettings.SettingsFolder, "configureddevices.xml"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Assert.False(CBool(clsSettings.ConfiguredDevices.ContainsName("Teller 2")))
+        End Using
+        Assert.True(CBool(clsSettings.ConfiguredDevices.ContainsName("Teller 2")))
     End Sub
 
     <Fact>

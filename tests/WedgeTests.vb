@@ -102,4 +102,32 @@ Public Class WedgeTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A cell with a comma, quotes and a line break comes back from the file as it was written,
+    ''' in one record.
+    ''' </summary>
+    <Fact>
+    Public Sub CsvCellsComeBackAsWritten()
+        Dim dtTable As New Data.DataTable()
+        dtTable.Columns.Add("Name")
+        dtTable.Columns.Add("Note")
+        dtTable.Rows.Add("Doe, John", "said ""paid""" & vbCrLf & "then left")
+        Dim msFile As New IO.MemoryStream()
+        modCsv.WriteDataTableToCsv(msFile, dtTable, True)
+        Dim dtRead As Data.DataTable = modCsv.ReadCsvToDataTable(New IO.MemoryStream(msFile.ToArray()), True)
+        Assert.Equal(1, dtRead.Rows.Count)
+        Assert.Equal(dtTable.Rows(0).ItemArray, dtRead.Rows(0).ItemArray)
+    End Sub
+
+    <Fact>
+    Public Sub RsaEncryptionGivesCipherTextThatDecryptsBack()
+        Dim strCipher As String = modEncryption.RSAEncrypt("Bezahlt für Müller")
+        Assert.NotEqual("Bezahlt für Müller", strCipher)
+        Assert.Equal("Bezahlt für Müller", modEncryption.RSADecrypt(strCipher))
+    End Sub
+
+    <Fact>
+    Public Sub MicrAmountValueIgnoresSpacesAndDashes()
+        Assert.Equal(125D, MicrData.Parse("U000123U 062-000T 12345678U /00001 2-500/").AmountValue)
+    End Sub
 End Class
