@@ -98,10 +98,8 @@ Module modEncryption
 
             Dim plainData() As Byte = mByteConverter.GetBytes(strData)
 
-            Dim RSACrypto As RSACryptoServiceProvider = mRSA
-
             Dim cipherData() As Byte = _
-            RSACrypto.Encrypt(plainData, False)
+            mRSA.Encrypt(plainData, False)
             'Take the encrypted data and convert it to a base 64 string...
             Dim ciphermsg As String = Convert.ToBase64String(cipherData)
             Return ciphermsg
@@ -117,10 +115,8 @@ Module modEncryption
 
             Dim cipherData() As Byte = Convert.FromBase64String(strData)
 
-            Dim RSACrypto As RSACryptoServiceProvider = mRSA
-
             Dim plainData() As Byte = _
-            RSACrypto.Decrypt(cipherData, False)
+            mRSA.Decrypt(cipherData, False)
             'Take the decrypted data and convert it to a string...
             Dim plainmsg As String = mByteConverter.GetString(plainData)
             Return plainmsg
