@@ -8,7 +8,7 @@ Imports ExcellaWedge
 Public Module modExcellaCmd
 
     Public Function RunExcellaCmd(ByVal strArguments As String) As String
-        Dim strExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..\..\..\..\003_ExcellaCmd\src\bin\Debug\net48\ExcellaCmd.exe".Replace("\"c, Path.DirectorySeparatorChar)))
+        Dim strExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..\..\..\..\ExcellaCmd\src\bin\Debug\net48\ExcellaCmd.exe".Replace("\"c, Path.DirectorySeparatorChar)))
         Dim psiStart As New ProcessStartInfo("mono", """" & strExe & """ " & strArguments)
         psiStart.UseShellExecute = False
         psiStart.RedirectStandardError = True
