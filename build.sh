@@ -7,7 +7,7 @@ export MONO_IOMAP=all
 # and user32 with the focused application (the wedge's).
 gcc -shared -fPIC -pthread -O2 -Wall -o stubs/kernel32/kernel32.so stubs/kernel32/kernel32.c
 gcc -shared -fPIC -O2 -Wall -o stubs/user32/user32.so stubs/user32/user32.c
-for p in stubs/ScannerStub/ScannerStub.vbproj 002_VeldaNo/src/VeldaNo.vbproj 002_VeldaNo/example/VeldaNoExample.vbproj \
+for p in stubs/ScannerStub/ScannerStub.vbproj VeldaNo/src/VeldaNo.vbproj VeldaNo/example/VeldaNoExample.vbproj \
          001_ExcellaWedge/src/ExcellaWedge.vbproj ExcellaCmd/src/ExcellaCmd.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
 done
