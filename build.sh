@@ -8,7 +8,7 @@ export MONO_IOMAP=all
 gcc -shared -fPIC -pthread -O2 -Wall -o stubs/kernel32/kernel32.so stubs/kernel32/kernel32.c
 gcc -shared -fPIC -O2 -Wall -o stubs/user32/user32.so stubs/user32/user32.c
 for p in stubs/ScannerStub/ScannerStub.vbproj VeldaNo/src/VeldaNo.vbproj VeldaNo/example/VeldaNoExample.vbproj \
-         001_ExcellaWedge/src/ExcellaWedge.vbproj ExcellaCmd/src/ExcellaCmd.vbproj tests/Tests.vbproj; do
+         ExcellaWedge/src/ExcellaWedge.vbproj ExcellaCmd/src/ExcellaCmd.vbproj tests/Tests.vbproj; do
   dotnet build -nologo -v q "$p"
 done
 # Mono reaches the stand-ins through a dllmap beside each VeldaNo.dll and ExcellaWedge.exe built.
