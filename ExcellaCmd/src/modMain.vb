@@ -194,16 +194,16 @@ Module modMain
 	Private Sub CommandSetConfig(lstParams As List(Of String))
 		
 		Dim strConfigXml As String
-		Dim strConfigIDChk As String
-		Dim strConfigIDMSR As String
+		Dim strChequeFormat As String
+		Dim strMsrFormat As String
 		
 		' Each file is read in full before anything is sent. Too few parameters or a missing file
 		' throws, which SendCommand reports without uploading.
 		strConfigXml = System.IO.File.ReadAllText(lstParams(0))
-		strConfigIDChk = System.IO.File.ReadAllText(lstParams(1))
-		strConfigIDMSR = System.IO.File.ReadAllText(lstParams(2))
+		strChequeFormat = System.IO.File.ReadAllText(lstParams(1))
+		strMsrFormat = System.IO.File.ReadAllText(lstParams(2))
 		
-		m_ewaApi.UploadConfiguration(strConfigXml, strConfigIDChk, strConfigIDMSR)
+		m_ewaApi.UploadConfiguration(strConfigXml, strChequeFormat, strMsrFormat)
 
 	End Sub
 	
@@ -221,23 +221,23 @@ Module modMain
 
 	Private Sub WaitForAppExit()
 		
-		Dim prgMutexGlobal As New Mutex(False, "Global\ExcellaWedge")
-		Dim prgMutexLocal As New Mutex(False, "Local\ExcellaWedge")
+		Dim mMutexGlobal As New Mutex(False, "Global\ExcellaWedge")
+		Dim mMutexLocal As New Mutex(False, "Local\ExcellaWedge")
 
 		' Polls each mutex in turn with a zero timeout every 100 ms and stops only once both have
 		' been taken, meaning the wedge no longer holds either. There is no time limit, so this
 		' waits indefinitely while the wedge keeps running. Each is taken once and released again.
-		Do While prgMutexGlobal.WaitOne(TimeSpan.Zero, True) = False
+		Do While mMutexGlobal.WaitOne(TimeSpan.Zero, True) = False
 			Thread.Sleep(100)
 		Loop
-		Do While prgMutexLocal.WaitOne(TimeSpan.Zero, True) = False
+		Do While mMutexLocal.WaitOne(TimeSpan.Zero, True) = False
 			Thread.Sleep(100)
 		Loop
 		
-		prgMutexGlobal.ReleaseMutex
-		prgMutexLocal.ReleaseMutex
-		prgMutexGlobal.Close
-		prgMutexLocal.Close
+		mMutexGlobal.ReleaseMutex
+		mMutexLocal.ReleaseMutex
+		mMutexGlobal.Close
+		mMutexLocal.Close
 		
 	End Sub
 	
