@@ -150,7 +150,7 @@ Friend Class frmMain
         Try
             ' Only PnP entities with vendor ID 0801 and a four-decimal-digit product ID pass.
             ' Other USB traffic and modification events are ignored.
-            If Regex.IsMatch(e.NewEvent.Properties("TargetInstance").Value.Properties("Dependent").Value.ToString, "^\\\\.*\\root\\cimv2:Win32_PnPEntity\.DeviceID=""USB\\\\VID_0801&PID_(\d{4})\\\\([^\\])*""$") Then
+            If Regex.IsMatch(e.NewEvent.Properties("TargetInstance").Value.Properties("Dependent").Value.ToString, USB_DEVICE_REGEX) Then
                 ' Insertion and removal both call ReopenDevice; the processor works out the new
                 ' state itself.
                 If e.NewEvent.ClassPath.ClassName = "__InstanceCreationEvent" Then
@@ -287,14 +287,14 @@ Friend Class frmMain
     Protected Overrides Sub WndProc(ByRef m As Message)
         ' The WM_SYSCOMMAND message is sent when the user selects a command item
         ' from the Control menu, or when the user chooses the Maximize or Minimize button. 
-        If m.Msg = &H112 Then
+        If m.Msg = WM_SYSCOMMAND Then
             ' (the lower 4 bits of the wParam value are used internally; 
             'so they should be masked off by performing a logical AND 
             'with the value 0xFFF0 (&HFFF0L) before being compared 
             'against one of the system command values.)
             ' SC_MINIMIZE = &HF020
 
-            If (m.WParam.ToInt32 And &HFFF0) = &HF020 Then
+            If (m.WParam.ToInt32 And &HFFF0) = SC_MINIMIZE Then
                 ' Returning without calling the base swallows the minimise, so the window hides to
                 ' the tray instead of minimising.
                 Me.Visible = False
