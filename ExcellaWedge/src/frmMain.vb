@@ -322,7 +322,7 @@ Friend Class frmMain
         End If
     End Sub
 
-    Private Delegate Sub DelegateSetMenuItemEnable(ByVal blnEnabled As Boolean)
+    Private Delegate Sub DelegateSetMenuItemVisible(ByVal blnEnabled As Boolean)
     Public Property ActivateDeviceMenuItemVisible As Boolean
         Get
             Return mnuTrayActivateDevice.Visible
@@ -330,7 +330,7 @@ Friend Class frmMain
         Set(value As Boolean)
             If Me.InvokeRequired Then
                 ' Invoke waits until the UI thread has applied the visibility.
-                Invoke(New DelegateSetMenuItemEnable(AddressOf InvokeSetActivateSoftwareVisible), value)
+                Invoke(New DelegateSetMenuItemVisible(AddressOf InvokeSetActivateSoftwareVisible), value)
             Else
                 InvokeSetActivateSoftwareVisible(value)
             End If
