@@ -115,7 +115,7 @@ Public Class ProcessOptions
     ''' </summary>
     Public Shared ReadOnly Property CheckFront() As ProcessOptions
         Get
-            Return New ProcessOptions(ProcessReadMICR.E13B, ProcessEndorse.None, ProcessDocumentFeed.Manual, 10000, "0000", False, False, False)
+            Return New ProcessOptions(ProcessReadMICR.E13B, ProcessEndorse.None, ProcessDocumentFeed.Manual, DOCUMENT_FEED_TIMEOUT, "0000", False, False, False)
         End Get
     End Property
 
@@ -124,32 +124,32 @@ Public Class ProcessOptions
     ''' </summary>
     Public Shared ReadOnly Property CheckFrontAndBack() As ProcessOptions
         Get
-            Return New ProcessOptions(ProcessReadMICR.E13B, ProcessEndorse.None, ProcessDocumentFeed.Manual, 10000, "0000", False, False, False)
+            Return New ProcessOptions(ProcessReadMICR.E13B, ProcessEndorse.None, ProcessDocumentFeed.Manual, DOCUMENT_FEED_TIMEOUT, "0000", False, False, False)
         End Get
     End Property
 
     Public Shared ReadOnly Property MagStripe() As ProcessOptions
         Get
-            Return New ProcessOptions(ProcessReadMICR.None, ProcessEndorse.None, ProcessDocumentFeed.MagStripe, 10000, "0000", False, False, False)
+            Return New ProcessOptions(ProcessReadMICR.None, ProcessEndorse.None, ProcessDocumentFeed.MagStripe, DOCUMENT_FEED_TIMEOUT, "0000", False, False, False)
         End Get
     End Property
 
     Public Shared ReadOnly Property IDCard() As ProcessOptions
         Get
-            Return New ProcessOptions(ProcessReadMICR.None, ProcessEndorse.None, ProcessDocumentFeed.IDCard, 10000, "0000", False, False, False)
+            Return New ProcessOptions(ProcessReadMICR.None, ProcessEndorse.None, ProcessDocumentFeed.IDCard, DOCUMENT_FEED_TIMEOUT, "0000", False, False, False)
         End Get
     End Property
 
     Public Shared ReadOnly Property AnyFront() As ProcessOptions
         Get
-            Return New ProcessOptions(ProcessReadMICR.None, ProcessEndorse.None, ProcessDocumentFeed.Any, 10000, "0000", False, False, False)
+            Return New ProcessOptions(ProcessReadMICR.None, ProcessEndorse.None, ProcessDocumentFeed.Any, DOCUMENT_FEED_TIMEOUT, "0000", False, False, False)
         End Get
     End Property
 
     Public Shared ReadOnly Property AnyFrontAndBack() As ProcessOptions
         Get
             ' Unlike AnyFront, this preset reads the E13B code line.
-            Return New ProcessOptions(ProcessReadMICR.E13B, ProcessEndorse.None, ProcessDocumentFeed.Any, 10000, "0000", False, False, False)
+            Return New ProcessOptions(ProcessReadMICR.E13B, ProcessEndorse.None, ProcessDocumentFeed.Any, DOCUMENT_FEED_TIMEOUT, "0000", False, False, False)
         End Get
     End Property
 
