@@ -33,15 +33,15 @@ Public Class CommandStatus
     ''' in a numeric field makes UInt32.Parse throw.
     ''' </summary>
     Friend Sub New(ByVal xeElement As XmlElement)
-        Dim xeU As XmlElement
-        For Each xeU In xeElement
-            Select Case xeU.Name
-                Case "BadData" : BadData = xeU.InnerText
-                Case "CheckDS" : CheckDS = ParseTrueFalse(xeU.InnerText)
-                Case "ResponseType" : ResponseType = xeU.InnerText
-                Case "KVErrCnt" : ErrorCount = UInt32.Parse(xeU.InnerText)
-                Case "ReturnCode" : ReturnCode = UInt32.Parse(xeU.InnerText)
-                Case "ReturnMsg" : ReturnMsg = xeU.InnerText
+        Dim xeChild As XmlElement
+        For Each xeChild In xeElement
+            Select Case xeChild.Name
+                Case "BadData" : BadData = xeChild.InnerText
+                Case "CheckDS" : CheckDS = ParseTrueFalse(xeChild.InnerText)
+                Case "ResponseType" : ResponseType = xeChild.InnerText
+                Case "KVErrCnt" : ErrorCount = UInt32.Parse(xeChild.InnerText)
+                Case "ReturnCode" : ReturnCode = UInt32.Parse(xeChild.InnerText)
+                Case "ReturnMsg" : ReturnMsg = xeChild.InnerText
             End Select
         Next
         ' The list is filled after the loop because the count must be known first. The numbered
@@ -72,14 +72,14 @@ Public Class DocumentInfo
     ''' Fields the reply omits keep their default value, for example 0 for the size fields.
     ''' </summary>
     Friend Sub New(ByVal xeElement As XmlElement)
-        Dim xeU As XmlElement
-        For Each xeU In xeElement
-            Select Case xeU.Name
-                Case "DocUnits" : DocUnits = ParseDocumentUnits(xeU.InnerText)
-                Case "DocHeight" : DocHeight = UInt32.Parse(xeU.InnerText)
-                Case "DocWidth" : DocWidth = UInt32.Parse(xeU.InnerText)
-                Case "MICRFont" : MICRFont = ParseMICRFont(xeU.InnerText)
-                Case "MICRRaw" : MICRRaw = xeU.InnerText
+        Dim xeChild As XmlElement
+        For Each xeChild In xeElement
+            Select Case xeChild.Name
+                Case "DocUnits" : DocUnits = ParseDocumentUnits(xeChild.InnerText)
+                Case "DocHeight" : DocHeight = UInt32.Parse(xeChild.InnerText)
+                Case "DocWidth" : DocWidth = UInt32.Parse(xeChild.InnerText)
+                Case "MICRFont" : MICRFont = ParseMICRFont(xeChild.InnerText)
+                Case "MICRRaw" : MICRRaw = xeChild.InnerText
             End Select
         Next
     End Sub
@@ -111,10 +111,10 @@ Public Class ImagesInfo
 
     Friend Sub New(ByVal xeElement As XmlElement)
         Images = New List(Of ImageInfo)
-        Dim xeU As XmlElement
-        For Each xeU In xeElement
-            Select Case xeU.Name
-                Case "Number" : NumImages = UInt32.Parse(xeU.InnerText)
+        Dim xeChild As XmlElement
+        For Each xeChild In xeElement
+            Select Case xeChild.Name
+                Case "Number" : NumImages = UInt32.Parse(xeChild.InnerText)
             End Select
         Next
         Images.Clear()
@@ -146,18 +146,18 @@ Public Class MSRInfo
     Public Property TrackStatus3 As TrackStatus
 
     Friend Sub New(ByVal xeElement As XmlElement)
-        For Each x As XmlElement In xeElement
-            Select Case x.Name
+        For Each xeChild As XmlElement In xeElement
+            Select Case xeChild.Name
                 ' The card type is taken from the element named Number.
-                Case "Number" : Me.CardType = ParseCardType(x.InnerText)
-                Case "MPData" : MagnePrintData = x.InnerText
-                Case "MPStatus" : MagnePrintStatus = x.InnerText
-                Case "TrackData1" : TrackData1 = x.InnerText
-                Case "TrackData2" : TrackData2 = x.InnerText
-                Case "TrackData3" : TrackData3 = x.InnerText
-                Case "TrackStatus1" : TrackStatus1 = ParseTrackStatus(x.InnerText)
-                Case "TrackStatus2" : TrackStatus2 = ParseTrackStatus(x.InnerText)
-                Case "TrackStatus3" : TrackStatus3 = ParseTrackStatus(x.InnerText)
+                Case "Number" : Me.CardType = ParseCardType(xeChild.InnerText)
+                Case "MPData" : MagnePrintData = xeChild.InnerText
+                Case "MPStatus" : MagnePrintStatus = xeChild.InnerText
+                Case "TrackData1" : TrackData1 = xeChild.InnerText
+                Case "TrackData2" : TrackData2 = xeChild.InnerText
+                Case "TrackData3" : TrackData3 = xeChild.InnerText
+                Case "TrackStatus1" : TrackStatus1 = ParseTrackStatus(xeChild.InnerText)
+                Case "TrackStatus2" : TrackStatus2 = ParseTrackStatus(xeChild.InnerText)
+                Case "TrackStatus3" : TrackStatus3 = ParseTrackStatus(xeChild.InnerText)
             End Select
         Next
     End Sub
