@@ -136,14 +136,13 @@ Public Class UsbDevice
         If prResult.DeviceStatus.AutoFeeder = FeederState.DocumentPresent Then
             ' The next result can take as long as a scan, so the wait is the scan timeout plus
             ' 2000 ms, e.g. 6000 + 2000 = 8000. The read timeout stays widened after this call.
-            m_eucComms.ReadTimeout = CInt(m_intDocumentTimeout) + 2000
+            m_eucComms.ReadTimeout = m_intDocumentTimeout + 2000
             ' The device sends this result on its own, so nothing is written before reading.
             m_eucComms.WaitForData()
             Dim abytResult As Byte() = m_eucComms.ReadPacket()
             If abytResult Is Nothing Then Return Nothing
 
-            Dim xlResult As XmlDocument = ParseXML(Encoding.ASCII.GetString(abytResult))
-            prPartial = New ProcessResult(xlResult.DocumentElement)
+            prPartial = New ProcessResult(ParseXML(Encoding.ASCII.GetString(abytResult)).DocumentElement)
         End If
 
         Return New ExpressImage(abytData, prPartial)
@@ -151,28 +150,19 @@ Public Class UsbDevice
     Public Overrides Function ReadDeviceUsage() As DeviceUsage
         Dim xdResult As XmlDocument = DoExcellaXml("/excella?DeviceInformation=DeviceUsage")
         If xdResult Is Nothing Then Return Nothing
-        Const strUsage As String = "DeviceUsage"
-        Dim xeUsage As XmlElement = xdResult.DocumentElement
         ' The reply root wraps the section; the indexer takes the first child with that name and
         ' is Nothing when it is absent.
-        xeUsage = xeUsage(strUsage)
-        Return New DeviceUsage(xeUsage)
+        Return New DeviceUsage(xdResult.DocumentElement("DeviceUsage"))
     End Function
     Public Overrides Function ReadDeviceCapabilities() As DeviceCapabilities
         Dim xdResult As XmlDocument = DoExcellaXml("/excella?DeviceInformation=DeviceCapabilities")
         If xdResult Is Nothing Then Return Nothing
-        Const strCapabilities As String = "DeviceCapabilities"
-        Dim xeCapabilities As XmlElement = xdResult.DocumentElement
-        xeCapabilities = xeCapabilities(strCapabilities)
-        Return New DeviceCapabilities(xeCapabilities)
+        Return New DeviceCapabilities(xdResult.DocumentElement("DeviceCapabilities"))
     End Function
     Public Overrides Function ReadDeviceStatus() As DeviceStatus
         Dim xdResult As XmlDocument = DoExcellaXml("/excella?DeviceInformation=DeviceStatus")
         If xdResult Is Nothing Then Return Nothing
-        Const strStatus As String = "DeviceStatus"
-        Dim xeStatus As XmlElement = xdResult.DocumentElement
-        xeStatus = xeStatus(strStatus)
-        Return New DeviceStatus(xeStatus)
+        Return New DeviceStatus(xdResult.DocumentElement("DeviceStatus"))
     End Function
     Public Overrides Function SendCommand(ByVal strCommand As String) As String
         ' The command text is appended unescaped after "/excella?", and the reply is returned as
@@ -202,9 +192,8 @@ Public Class UsbDevice
         Return ParseXML(strData)
     End Function
     Private Function DoExcellaXml(ByVal strCommandUri As String, ByVal xdDocument As XmlDocument) As XmlDocument
-        Dim strDocument As String = SaveXML(xdDocument)
         ' The request body is the XML followed by one space.
-        Dim strData As String = DoExcellaString(strCommandUri, strDocument & " ")
+        Dim strData As String = DoExcellaString(strCommandUri, SaveXML(xdDocument) & " ")
         If strData Is Nothing Then Return Nothing
         If strData.StartsWith("<") = False AndAlso strData.Contains("?>") Then
             strData = strData.Substring(strData.IndexOf("?>") + 2)
@@ -222,14 +211,12 @@ Public Class UsbDevice
     End Sub
     Private Function DoExcellaString(ByVal strCommandUri As String, ByVal strDocument As String) As String
         ' The document is sent as UTF-8, the encoding its XML declaration names.
-        Dim abytDocument As Byte() = Encoding.UTF8.GetBytes(strDocument)
-        Dim abytData As Byte() = DoExcellaData(strCommandUri, abytDocument)
+        Dim abytData As Byte() = DoExcellaData(strCommandUri, Encoding.UTF8.GetBytes(strDocument))
         If abytData Is Nothing Then Return Nothing
         Return Encoding.ASCII.GetString(abytData)
     End Function
     Private Sub DoExcellaStringNoResponse(ByVal strCommandUri As String, ByVal strDocument As String)
-        Dim abytDocument As Byte() = Encoding.UTF8.GetBytes(strDocument)
-        DoExcellaDataNoResponse(strCommandUri, abytDocument)
+        DoExcellaDataNoResponse(strCommandUri, Encoding.UTF8.GetBytes(strDocument))
     End Sub
     Private Function DoExcellaData(ByVal strCommandUri As String) As Byte()
         Dim abytResult As Byte()
