@@ -36,35 +36,35 @@ Friend Class ExcellaUsbComm
     End Sub
 
     Public Function ReadBytes(ByVal intSize As UInt32) As Byte()
-        Dim abyt(0 To CInt(intSize) - 1) As Byte
-        Dim abyt2() As Byte
+        Dim abytResult(0 To CInt(intSize) - 1) As Byte
+        Dim abytChunk() As Byte
         Dim intOffset As Integer
         Dim swTimeout As New Stopwatch
 
         swTimeout.Start()
 
         Do
-            abyt2 = Read(intSize)
+            abytChunk = Read(intSize)
 
-            Array.Copy(abyt2, 0, abyt, intOffset, abyt2.Length)
-            intOffset += abyt2.Length
-            intSize -= abyt2.Length
+            Array.Copy(abytChunk, 0, abytResult, intOffset, abytChunk.Length)
+            intOffset += abytChunk.Length
+            intSize -= abytChunk.Length
 
-            If abyt2.Length = 0 Then
+            If abytChunk.Length = 0 Then
                 If swTimeout.Elapsed.TotalMilliseconds > ReadTimeout Then Throw New TimeoutException("Timed out reading from device")
             End If
         Loop While intSize > 0
 
-        Return abyt
+        Return abytResult
     End Function
 
     Public Function ReadPacket() As Byte()
         Dim intSize As Integer
-        Dim abyt() As Byte
+        Dim abytHeader() As Byte
 
-        abyt = ReadBytes(4)
-        If abyt Is Nothing Then Return Nothing
-        intSize = CUInt(CInt(abyt(3)) Or CInt(abyt(2)) << 8 Or CInt(abyt(1)) << 16 Or CInt(abyt(0)) << 24)
+        abytHeader = ReadBytes(4)
+        If abytHeader Is Nothing Then Return Nothing
+        intSize = CInt(abytHeader(3)) Or CInt(abytHeader(2)) << 8 Or CInt(abytHeader(1)) << 16 Or CInt(abytHeader(0)) << 24
 
         Return ReadBytes(intSize)
     End Function
@@ -90,9 +90,8 @@ Friend Class ExcellaUsbComm
 
     Public Sub EmptyReceiveBuffer()
         Dim swTimeout As Stopwatch
-        Dim abyt() As Byte
+        Dim abytChunk() As Byte
         Dim intAvailable As UInt32
-        Dim ts As TimeSpan
 
         swTimeout = New Stopwatch
 
@@ -101,11 +100,10 @@ Friend Class ExcellaUsbComm
             swTimeout.Start()
 
             Do
-                abyt = Read(intAvailable, 100)
-                intAvailable -= abyt.Length
+                abytChunk = Read(intAvailable, 100)
+                intAvailable -= abytChunk.Length
                 If intAvailable <= 0 Then Exit Do
-                ts = swTimeout.Elapsed
-            Loop Until ts.TotalMilliseconds >= 500
+            Loop Until swTimeout.Elapsed.TotalMilliseconds >= 500
         End If
     End Sub
 
