@@ -13,24 +13,24 @@ Public Class frmDebug
     Private Sub timLogUpdateTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timLogUpdateTimer.Tick
         If m_areLogItemsWaiting.WaitOne(0) Then
             Dim blnScrollLog As Boolean
-            Dim intAddCount As Integer? = Nothing
-            Dim intStartIndex As Integer?
+            Dim intLastIndex As Integer? = Nothing
+            Dim intAddedIndex As Integer?
 
             blnScrollLog = (lbLog.SelectedIndex = lbLog.Items.Count - 1)
 
             Do
                 SyncLock m_qIncommingLogEntries
                     If m_qIncommingLogEntries.Count > 0 Then
-                        intStartIndex = AddLog(m_qIncommingLogEntries.Dequeue)
-                        If Not intStartIndex Is Nothing Then intAddCount = intStartIndex
+                        intAddedIndex = AddLog(m_qIncommingLogEntries.Dequeue)
+                        If Not intAddedIndex Is Nothing Then intLastIndex = intAddedIndex
                     Else
                         Exit Do
                     End If
                 End SyncLock
             Loop
 
-            If blnScrollLog AndAlso Not intAddCount Is Nothing Then
-                lbLog.SelectedIndex = intAddCount.Value
+            If blnScrollLog AndAlso Not intLastIndex Is Nothing Then
+                lbLog.SelectedIndex = intLastIndex.Value
             End If
         End If
     End Sub
