@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports System.Xml.Serialization
-Imports ExcellaWedge.Interop.ExistCheque
 Imports System.IO
 
 ''' <summary>

@@ -1,7 +1,6 @@
 Imports System
 Imports System.IO
 Imports System.Text.RegularExpressions
-Imports ExcellaWedge.VeldaNo
 Imports System.Management
 Imports System.Exception
 
