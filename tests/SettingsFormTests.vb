@@ -259,9 +259,9 @@ Public Class SettingsFormTests
         clsSettings.SaveConfiguredDevices()
         GetType(clsSettings).GetField("m_lstConfiguredDevices", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         Using fsLock As New FileStream(Path.Combine(clsSettings.SettingsFolder, "configureddevices.xml"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
-            Assert.False(CBool(clsSettings.ConfiguredDevices.ContainsName("Teller 2")))
+            Assert.False(clsSettings.ConfiguredDevices.ContainsName("Teller 2"))
         End Using
-        Assert.True(CBool(clsSettings.ConfiguredDevices.ContainsName("Teller 2")))
+        Assert.True(clsSettings.ConfiguredDevices.ContainsName("Teller 2"))
     End Sub
 
     <Fact>

@@ -11,7 +11,7 @@ Public Class clsConfiguredDeviceCollection
     Public Sub New()
     End Sub
 
-    Public Function ContainsName(ByVal strName As String) As String
+    Public Function ContainsName(ByVal strName As String) As Boolean
 
         For Each cdDevice As clsConfiguredDevice In Me
             If (cdDevice.Name = strName) Then Return True

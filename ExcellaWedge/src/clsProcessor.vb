@@ -302,7 +302,7 @@ Friend Class clsProcessor
         d = Nothing
       End Try
 
-    ElseIf Settings.ConnectionType = "Configured" And CBool(clsSettings.ConfiguredDevices.ContainsName(Settings.ConnectionConfiguredName)) Then
+    ElseIf Settings.ConnectionType = "Configured" And clsSettings.ConfiguredDevices.ContainsName(Settings.ConnectionConfiguredName) Then
       ' Open network device
       Dim strIP As String = clsSettings.ConfiguredDevices.GetDevice(Settings.ConnectionConfiguredName).Network
       If strIP.Contains("://") = False Then
