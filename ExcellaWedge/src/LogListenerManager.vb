@@ -13,7 +13,7 @@ Friend Class LogListenerManager
         End Set
     End Property
 
-    Public Shared Property LogFileListener() As Log.LogLevel
+    Public Shared Property LogFileListenerLevel() As Log.LogLevel
         Get
             Return m_llLogFileListener.ListenerLevel
         End Get
@@ -22,7 +22,7 @@ Friend Class LogListenerManager
         End Set
     End Property
 
-    Public Shared Property MainFormLogListener() As Log.LogLevel
+    Public Shared Property MainFormLogListenerLevel() As Log.LogLevel
         Get
             Return m_llMainFormLogListener.ListenerLevel
         End Get

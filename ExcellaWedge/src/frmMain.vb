@@ -274,7 +274,7 @@ Friend Class frmMain
 
     Private Sub cmbLogLevel_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbLogLevel.SelectedIndexChanged
         ' Each change is applied to the live listener and saved immediately.
-        LogListenerManager.MainFormLogListener = cmbLogLevel.SelectedIndex
+        LogListenerManager.MainFormLogListenerLevel = cmbLogLevel.SelectedIndex
         Settings.LogScreenLogLevel = cmbLogLevel.SelectedIndex
         Settings.SaveSettings()
     End Sub
