@@ -102,11 +102,11 @@ Public Class ExcellaWedgeAPI
         xmlConfig.XmlResolver = Nothing
         xmlConfig.LoadXml(strConfigText)
 
-        Using mstrStream As New MemoryStream()
-            xmlConfig.Save(mstrStream)
-            mstrStream.Position = 0
+        Using objStream As New MemoryStream()
+            xmlConfig.Save(objStream)
+            objStream.Position = 0
             Dim xmlSerializer As New XmlSerializer(GetType(clsSettings))
-            Dim stsUploaded As clsSettings = xmlSerializer.Deserialize(mstrStream)
+            Dim stsUploaded As clsSettings = xmlSerializer.Deserialize(objStream)
             ' The MSR format path is checked before the settings are replaced.
             strMsrFormatPath = GetPathInFolder(clsGlobal.g_strPredefinedMSRFormatPath, stsUploaded.MsrOutputFormatFile)
             Settings = stsUploaded
