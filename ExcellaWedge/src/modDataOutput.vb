@@ -243,7 +243,6 @@ Module modDataOutput
     Private Sub SendScannedCheckDataToKeyboard(ByVal strRawData As String, ByVal strChqNo As String, ByVal strBsb As String, ByVal strAccNo As String, ByVal decValue As Decimal)
         Dim strTagOrPlainText As String
         Dim strFinalString As String = ""
-        Dim strSend As String
 
         Try
             If g_strFinalFormat.Length > 0 Then
@@ -272,10 +271,8 @@ Module modDataOutput
 
             End If
 
-            strSend = strFinalString
-
             clsSendKeys.Begin()
-            clsSendKeys.SendString(strSend)
+            clsSendKeys.SendString(strFinalString)
             clsSendKeys.Finish()
         Catch exThr As Threading.ThreadAbortException 'Do not catch thread aborts
             Throw
@@ -287,7 +284,6 @@ Module modDataOutput
     Private Sub SendScannedCheckDataToKeyboard(ByVal decValue As Decimal)
         Dim strTagOrPlainText As String
         Dim strFinalString As String = ""
-        Dim strSend As String
 
         Try
             ' The value is typed only when the value format appears in the final format; otherwise
@@ -308,10 +304,8 @@ Module modDataOutput
                 Next
             End If
 
-            strSend = strFinalString
-
             clsSendKeys.Begin()
-            clsSendKeys.SendString(strSend)
+            clsSendKeys.SendString(strFinalString)
             clsSendKeys.Finish()
         Catch exThr As Threading.ThreadAbortException 'Do not catch thread aborts
             Throw
