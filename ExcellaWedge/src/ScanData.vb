@@ -276,7 +276,7 @@ Implements IDisposable
                                             Select Case dpProcess.Images.Images(i).Side
                                                 Case ImageSide.Front
                                                     If Settings.ChequePrintingFrontOnImage Then
-                                                        Dim hscale As Integer = CInt(If(dpProcess.Printing.Front.Style = PrintStyle.DoubleHigh, 2, 1))
+                                                        Dim hscale As Integer = If(dpProcess.Printing.Front.Style = PrintStyle.DoubleHigh, 2, 1)
                                                         Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Front.Font = PrintFont.MICR, 17, 27) / intComparisonResolution), CType(IIf(dpProcess.Printing.Front.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
                                                             Using mtxHScale As Matrix = New Matrix(hscale, 0, 0, 1, 0, 0)
                                                                 g.Transform = mtxHScale
@@ -286,7 +286,7 @@ Implements IDisposable
                                                     End If
                                                 Case ImageSide.Back
                                                     If Settings.ChequePrintingBackOnImage Then
-                                                        Dim hscale As Integer = CInt(If(dpProcess.Printing.Back.Style = PrintStyle.DoubleHigh, 2, 1))
+                                                        Dim hscale As Integer = If(dpProcess.Printing.Back.Style = PrintStyle.DoubleHigh, 2, 1)
                                                         Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Back.Font = PrintFont.MICR, 17, 27) / intComparisonResolution), CType(IIf(dpProcess.Printing.Back.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
                                                             Using mtxHScale As Matrix = New Matrix(hscale, 0, 0, 1, 0, 0)
                                                                 g.Transform = mtxHScale
@@ -669,7 +669,7 @@ Implements IDisposable
         While File.Exists(strFileName)
             ' The first free name gets " (1)". If "x.xml" exists, the result is "x (1).xml", then
             ' "x (2).xml", and so on.
-            i = CInt(i + 1)
+            i = i + 1
             strFileName = strBaseName + " (" + i.ToString() + ")" + strExtension
         End While
 
