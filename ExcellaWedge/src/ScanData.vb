@@ -124,11 +124,11 @@ Implements IDisposable
         ' Scans at 200 dpi keep full size, and any other resolution is halved. A 1600x700 scan at
         ' 300 dpi becomes 800x350, and all text sizes and margins below are divided by the same
         ' number.
-        Dim intComparisonResolution As Integer
+        Dim intResolutionDivisor As Integer
         If Settings.ScanningResolution = 200 Then
-            intComparisonResolution = 1
+            intResolutionDivisor = 1
         Else
-            intComparisonResolution = 2
+            intResolutionDivisor = 2
         End If
 
         Dim m_bytImage As Byte()
@@ -147,16 +147,16 @@ Implements IDisposable
                             Using bitExpress As Bitmap = DirectCast(System.Drawing.Image.FromStream(msStream), Bitmap)
                                 ' The new bitmap is always 24bpp RGB, whatever format the scanner
                                 ' sent. The text and the greyscale step both work on this copy.
-                                bitImage = New Bitmap(CInt(Round(bitExpress.Width / intComparisonResolution)), CInt(Round(bitExpress.Height / intComparisonResolution)), PixelFormat.Format24bppRgb)
+                                bitImage = New Bitmap(CInt(Round(bitExpress.Width / intResolutionDivisor)), CInt(Round(bitExpress.Height / intResolutionDivisor)), PixelFormat.Format24bppRgb)
                                 Using g As Graphics = Graphics.FromImage(bitImage)
                                     If blnExpress Then
                                         ' The negative height flips the image vertically: drawing
                                         ' starts at the bottom edge and goes upward. With a 1000
                                         ' px high scan and divisor 2, the rectangle is y=500,
                                         ' height -500.
-                                        g.DrawImage(bitExpress, New Rectangle(0, CInt(Round(bitExpress.Height / intComparisonResolution)), CInt(Round(bitExpress.Width / intComparisonResolution)), CInt(Round(-bitExpress.Height / intComparisonResolution))))
+                                        g.DrawImage(bitExpress, New Rectangle(0, CInt(Round(bitExpress.Height / intResolutionDivisor)), CInt(Round(bitExpress.Width / intResolutionDivisor)), CInt(Round(-bitExpress.Height / intResolutionDivisor))))
                                     Else
-                                        g.DrawImage(bitExpress, New Rectangle(0, 0, CInt(Round(bitExpress.Width / intComparisonResolution)), CInt(Round(bitExpress.Height / intComparisonResolution))))
+                                        g.DrawImage(bitExpress, New Rectangle(0, 0, CInt(Round(bitExpress.Width / intResolutionDivisor)), CInt(Round(bitExpress.Height / intResolutionDivisor))))
                                     End If
 
                                     If strResponseType = "CHECK" Then
@@ -171,7 +171,7 @@ Implements IDisposable
                                                     ' The font is 17 px for the MICR print font and 27
                                                     ' px for any other, divided by the resolution
                                                     ' divisor. For example, 27 / 2 gives 13.5 px.
-                                                    Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Front.Font = PrintFont.MICR, 17, 27) / intComparisonResolution), CType(IIf(dpProcess.Printing.Front.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
+                                                    Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Front.Font = PrintFont.MICR, 17, 27) / intResolutionDivisor), CType(IIf(dpProcess.Printing.Front.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
                                                         Using mtxHScale As Matrix = New Matrix(hscale, 0, 0, 1, 0, 0)
                                                             ' The transform is set only after the scan has been
                                                             ' drawn, so it stretches the printed text and not
@@ -183,20 +183,20 @@ Implements IDisposable
                                                             ' the way down the free height. With an 800 px wide
                                                             ' image and divisor 2: x = (800 - 25) / 2 = 387.5,
                                                             ' which the 2x transform moves to 775.
-                                                            g.DrawString(dpProcess.Printing.Front.Message, fntFont, Brushes.Black, CSng((bitImage.Width - (50 / intComparisonResolution)) / hscale), CSng((bitImage.Height - fntFont.Height) / 4), New StringFormat(StringFormatFlags.DirectionRightToLeft Or StringFormatFlags.NoWrap Or StringFormatFlags.NoClip))
+                                                            g.DrawString(dpProcess.Printing.Front.Message, fntFont, Brushes.Black, CSng((bitImage.Width - (50 / intResolutionDivisor)) / hscale), CSng((bitImage.Height - fntFont.Height) / 4), New StringFormat(StringFormatFlags.DirectionRightToLeft Or StringFormatFlags.NoWrap Or StringFormatFlags.NoClip))
                                                         End Using
                                                     End Using
                                                 End If
                                             Case ImageSide.Back
                                                 If Settings.ChequePrintingBackOnImage Then
                                                     Dim hscale As Integer = CInt(IIf(dpProcess.Printing.Back.Style = PrintStyle.DoubleHigh, 2, 1))
-                                                    Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Back.Font = PrintFont.MICR, 17, 27) / intComparisonResolution), CType(IIf(dpProcess.Printing.Back.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
+                                                    Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Back.Font = PrintFont.MICR, 17, 27) / intResolutionDivisor), CType(IIf(dpProcess.Printing.Back.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
                                                         Using mtxHScale As Matrix = New Matrix(hscale, 0, 0, 1, 0, 0)
                                                             g.Transform = mtxHScale
                                                             ' Back text starts 50/divisor px from the left edge
                                                             ' and is centred on the height, unlike the front
                                                             ' text.
-                                                            g.DrawString(dpProcess.Printing.Back.Message, fntFont, Brushes.Black, CSng((50 / intComparisonResolution) / hscale), CSng((bitImage.Height - fntFont.Height) / 2), New StringFormat(StringFormatFlags.NoWrap Or StringFormatFlags.NoClip))
+                                                            g.DrawString(dpProcess.Printing.Back.Message, fntFont, Brushes.Black, CSng((50 / intResolutionDivisor) / hscale), CSng((bitImage.Height - fntFont.Height) / 2), New StringFormat(StringFormatFlags.NoWrap Or StringFormatFlags.NoClip))
                                                         End Using
                                                     End Using
                                                 End If
@@ -262,14 +262,14 @@ Implements IDisposable
 
                             Using msStream As New MemoryStream(m_bytImage)
                                 Using bitScan As Bitmap = DirectCast(System.Drawing.Image.FromStream(msStream), Bitmap)
-                                    bitImage = New Bitmap(CInt(Round(bitScan.Width / intComparisonResolution)), CInt(Round(bitScan.Height / intComparisonResolution)), PixelFormat.Format24bppRgb)
+                                    bitImage = New Bitmap(CInt(Round(bitScan.Width / intResolutionDivisor)), CInt(Round(bitScan.Height / intResolutionDivisor)), PixelFormat.Format24bppRgb)
                                     Using g As Graphics = Graphics.FromImage(bitImage)
                                         If blnExpress Then
                                             ' The negative height flips the image vertically, the
                                             ' same as the express download path.
-                                            g.DrawImage(bitScan, New Rectangle(0, CInt(Round(bitScan.Height / intComparisonResolution)), CInt(Round(bitScan.Width / intComparisonResolution)), CInt(Round(-bitScan.Height / intComparisonResolution))))
+                                            g.DrawImage(bitScan, New Rectangle(0, CInt(Round(bitScan.Height / intResolutionDivisor)), CInt(Round(bitScan.Width / intResolutionDivisor)), CInt(Round(-bitScan.Height / intResolutionDivisor))))
                                         Else
-                                            g.DrawImage(bitScan, New Rectangle(0, 0, CInt(Round(bitScan.Width / intComparisonResolution)), CInt(Round(bitScan.Height / intComparisonResolution))))
+                                            g.DrawImage(bitScan, New Rectangle(0, 0, CInt(Round(bitScan.Width / intResolutionDivisor)), CInt(Round(bitScan.Height / intResolutionDivisor))))
                                         End If
 
                                         If strResponseType = "CHECK" Then
@@ -277,20 +277,20 @@ Implements IDisposable
                                                 Case ImageSide.Front
                                                     If Settings.ChequePrintingFrontOnImage Then
                                                         Dim hscale As Integer = If(dpProcess.Printing.Front.Style = PrintStyle.DoubleHigh, 2, 1)
-                                                        Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Front.Font = PrintFont.MICR, 17, 27) / intComparisonResolution), CType(IIf(dpProcess.Printing.Front.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
+                                                        Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Front.Font = PrintFont.MICR, 17, 27) / intResolutionDivisor), CType(IIf(dpProcess.Printing.Front.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
                                                             Using mtxHScale As Matrix = New Matrix(hscale, 0, 0, 1, 0, 0)
                                                                 g.Transform = mtxHScale
-                                                                g.DrawString(dpProcess.Printing.Front.Message, fntFont, Brushes.Black, CSng((bitImage.Width - (50 / intComparisonResolution)) / hscale), CSng((bitImage.Height - fntFont.Height) / 4), New StringFormat(StringFormatFlags.DirectionRightToLeft Or StringFormatFlags.NoWrap Or StringFormatFlags.NoClip))
+                                                                g.DrawString(dpProcess.Printing.Front.Message, fntFont, Brushes.Black, CSng((bitImage.Width - (50 / intResolutionDivisor)) / hscale), CSng((bitImage.Height - fntFont.Height) / 4), New StringFormat(StringFormatFlags.DirectionRightToLeft Or StringFormatFlags.NoWrap Or StringFormatFlags.NoClip))
                                                             End Using
                                                         End Using
                                                     End If
                                                 Case ImageSide.Back
                                                     If Settings.ChequePrintingBackOnImage Then
                                                         Dim hscale As Integer = If(dpProcess.Printing.Back.Style = PrintStyle.DoubleHigh, 2, 1)
-                                                        Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Back.Font = PrintFont.MICR, 17, 27) / intComparisonResolution), CType(IIf(dpProcess.Printing.Back.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
+                                                        Using fntFont As Font = New Font(FontFamily.GenericMonospace, CSng(IIf(dpProcess.Printing.Back.Font = PrintFont.MICR, 17, 27) / intResolutionDivisor), CType(IIf(dpProcess.Printing.Back.Style = PrintStyle.Bold, FontStyle.Bold, FontStyle.Regular), FontStyle), GraphicsUnit.Pixel)
                                                             Using mtxHScale As Matrix = New Matrix(hscale, 0, 0, 1, 0, 0)
                                                                 g.Transform = mtxHScale
-                                                                g.DrawString(dpProcess.Printing.Back.Message, fntFont, Brushes.Black, CSng((50 / intComparisonResolution) / hscale), CSng((bitImage.Height - fntFont.Height) / 2), New StringFormat(StringFormatFlags.NoWrap Or StringFormatFlags.NoClip))
+                                                                g.DrawString(dpProcess.Printing.Back.Message, fntFont, Brushes.Black, CSng((50 / intResolutionDivisor) / hscale), CSng((bitImage.Height - fntFont.Height) / 2), New StringFormat(StringFormatFlags.NoWrap Or StringFormatFlags.NoClip))
                                                             End Using
                                                         End Using
                                                     End If
