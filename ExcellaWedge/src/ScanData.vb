@@ -131,8 +131,8 @@ Implements IDisposable
             intResolutionDivisor = 2
         End If
 
-        Dim m_bytImage As Byte()
-        Dim i As Integer, m_sprExpressBuffer As ExpressImage
+        Dim bytImage As Byte()
+        Dim i As Integer, eiExpressImage As ExpressImage
 
         If Not prResult.ImagesInfo Is Nothing Then
             If prResult.ImagesInfo.NumImages > 0 Then
@@ -141,9 +141,9 @@ Implements IDisposable
                     ' of image 0.
                     If prResult.ImagesInfo.Images(0).ImageSize > 0 Then
                         Dim bitImage As Bitmap = Nothing
-                        m_sprExpressBuffer = dDevice.DownloadImageExpress(prResult)
-                        _NextScanResult = m_sprExpressBuffer.ProcessResult
-                        Using msStream As New MemoryStream(m_sprExpressBuffer.Image)
+                        eiExpressImage = dDevice.DownloadImageExpress(prResult)
+                        _NextScanResult = eiExpressImage.ProcessResult
+                        Using msStream As New MemoryStream(eiExpressImage.Image)
                             Using bitExpress As Bitmap = DirectCast(System.Drawing.Image.FromStream(msStream), Bitmap)
                                 ' The new bitmap is always 24bpp RGB, whatever format the scanner
                                 ' sent. The text and the greyscale step both work on this copy.
@@ -258,9 +258,9 @@ Implements IDisposable
                     For i = 0 To CInt(If(strResponseType = "CHECK", prResult.ImagesInfo.NumImages - 1, 0))
                         If prResult.ImagesInfo.Images(i).ImageSize > 0 Then
                             Dim bitImage As Bitmap = Nothing
-                            m_bytImage = dDevice.DownloadImage(i, prResult)
+                            bytImage = dDevice.DownloadImage(i, prResult)
 
-                            Using msStream As New MemoryStream(m_bytImage)
+                            Using msStream As New MemoryStream(bytImage)
                                 Using bitScan As Bitmap = DirectCast(System.Drawing.Image.FromStream(msStream), Bitmap)
                                     bitImage = New Bitmap(CInt(Round(bitScan.Width / intResolutionDivisor)), CInt(Round(bitScan.Height / intResolutionDivisor)), PixelFormat.Format24bppRgb)
                                     Using g As Graphics = Graphics.FromImage(bitImage)
