@@ -464,10 +464,10 @@ Implements IDisposable
 
     Private Sub SaveImage(bBitmap As Bitmap, strFileNameBase As String)
         ' Get file format.
-        Dim NextScanFormat As String = If(ResponseType = "CHECK", Settings.ScanningImageFormat, Settings.ScanningImageFormatIDCard)
+        Dim strImageFormat As String = If(ResponseType = "CHECK", Settings.ScanningImageFormat, Settings.ScanningImageFormatIDCard)
 
         ' Save image.
-        Select Case NextScanFormat
+        Select Case strImageFormat
             ' Plain "TIFF" has no colour variant. Any format not listed here saves nothing.
             Case "TIFF"
                 SaveTiff(strFileNameBase & ".tif", bBitmap)
