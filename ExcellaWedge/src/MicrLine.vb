@@ -278,23 +278,23 @@ Public Class MicrLine
         _BsbOutput = Bsb
         _AccountOutput = Account
 
-        For Each field As Object In g_strFieldsFormatArr
-            Select Case DirectCast(field, clsOutputField).Name.ToLower
+        For Each field As clsOutputField In g_strFieldsFormatArr
+            Select Case field.Name.ToLower
                 Case "<cheqno>"
                     If AuxDomestic IsNot Nothing Then
-                        _AuxDomesticOutput = FormatField(AuxDomestic, DirectCast(field, clsOutputField))
+                        _AuxDomesticOutput = FormatField(AuxDomestic, field)
                     Else
                         _AuxDomesticOutput = ""
                     End If
                 Case "<bsb>"
                     If Bsb IsNot Nothing Then
-                        _BsbOutput = FormatField(Bsb, DirectCast(field, clsOutputField))
+                        _BsbOutput = FormatField(Bsb, field)
                     Else
                         _BsbOutput = ""
                     End If
                 Case "<accno>"
                     If Account IsNot Nothing Then
-                        _AccountOutput = FormatField(Account, DirectCast(field, clsOutputField))
+                        _AccountOutput = FormatField(Account, field)
                     Else
                         _AccountOutput = ""
                     End If
