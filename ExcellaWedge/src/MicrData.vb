@@ -203,10 +203,10 @@ Public Class MicrData
 
   Public ReadOnly Property AmountValue() As Decimal
     Get
-      Dim pdblValue As Decimal
+      Dim decValue As Decimal
       ' if amount length cannot be parsed or amount length is 0 (ex. after removing blank spaces)
-      If (Me.m_strAmount IsNot Nothing) AndAlso (Me.AmountClean.Length > 0) AndAlso Decimal.TryParse(Me.AmountClean, pdblValue) Then
-        Return pdblValue / 100@
+      If (Me.m_strAmount IsNot Nothing) AndAlso (Me.AmountClean.Length > 0) AndAlso Decimal.TryParse(Me.AmountClean, decValue) Then
+        Return decValue / 100@
       Else
         Return 0@
       End If
