@@ -68,7 +68,7 @@ Public Class AifRecord
         Dim xsRecordSerializer As New XmlSerializer(GetType(AifRecord))
 
         Using fsRecordStream As New IO.FileStream(strFileName, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
-            xsRecordSerializer.Serialize(CType(fsRecordStream, IO.Stream), Me)
+            xsRecordSerializer.Serialize(fsRecordStream, Me)
         End Using
 
     End Sub
