@@ -210,8 +210,8 @@ Class clsOutputField
         Get
             Return m_intTruncateFrom
         End Get
-        Set(ByVal blnValue As Integer)
-            m_intTruncateFrom = blnValue
+        Set(ByVal intValue As Integer)
+            m_intTruncateFrom = intValue
         End Set
     End Property
 End Class
