@@ -37,23 +37,23 @@ Public Class ScanHistory
             Return Nothing
           End If
         Else
-          Dim mdSource As String = String.Empty
+          Dim strSource As String = String.Empty
           If sdScan.MicrLine.AuxDomesticValid Then
-            mdSource &= "|" & sdScan.MicrLine.AuxDomestic
+            strSource &= "|" & sdScan.MicrLine.AuxDomestic
           Else
-            mdSource &= "|"
+            strSource &= "|"
           End If
           If sdScan.MicrLine.BsbValid Then
-            mdSource &= "|" & sdScan.MicrLine.Bsb
+            strSource &= "|" & sdScan.MicrLine.Bsb
           Else
-            mdSource &= "|"
+            strSource &= "|"
           End If
           If sdScan.MicrLine.AccountValid Then
-            mdSource &= "|" & sdScan.MicrLine.Account
+            strSource &= "|" & sdScan.MicrLine.Account
           Else
-            mdSource &= "|"
+            strSource &= "|"
           End If
-          Return "CHECK|" & SHA1(mdSource)
+          Return "CHECK|" & SHA1(strSource)
         End If
       Case "IDCARD"
         Return Nothing
@@ -70,9 +70,9 @@ Public Class ScanHistory
 
   Private Shared Function SHA1(ByVal strSource As String) As String
     Using sha1Hasher As New System.Security.Cryptography.SHA1Managed
-      Dim abytrResult() As Byte = sha1Hasher.ComputeHash(System.Text.Encoding.UTF8.GetBytes(strSource))
-      Dim sbResult As New System.Text.StringBuilder(abytrResult.Length * 2)
-      For Each bytByte As Byte In abytrResult
+      Dim abytResult() As Byte = sha1Hasher.ComputeHash(System.Text.Encoding.UTF8.GetBytes(strSource))
+      Dim sbResult As New System.Text.StringBuilder(abytResult.Length * 2)
+      For Each bytByte As Byte In abytResult
         sbResult.Append(bytByte.ToString("X2"))
       Next
       Return sbResult.ToString
