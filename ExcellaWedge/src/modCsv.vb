@@ -141,8 +141,8 @@ Module modCsv
         Dim blnInQuotes As Boolean
         ' The quote flag flips on every quote character, so a doubled quote inside a quoted field
         ' leaves it set.
-        For Each strCharacter As Char In strLine.ToCharArray
-            If strCharacter = "," And Not blnInQuotes Then
+        For Each chrCharacter As Char In strLine.ToCharArray
+            If chrCharacter = "," And Not blnInQuotes Then
                 ' boundary
                 If strThisPhrase.StartsWith("""") And strThisPhrase.EndsWith("""") And strThisPhrase.Length >= 2 Then
                     strThisPhrase = strThisPhrase.Substring(1, strThisPhrase.Length - 2)
@@ -151,9 +151,9 @@ Module modCsv
                 lstReturn.Add(strThisPhrase)
                 strThisPhrase = ""
             Else
-                If strCharacter = """"c Then blnInQuotes = Not blnInQuotes
+                If chrCharacter = """"c Then blnInQuotes = Not blnInQuotes
                 ' Add the character
-                strThisPhrase &= strCharacter
+                strThisPhrase &= chrCharacter
             End If
         Next
         ' Handle the last phrase on the line.
