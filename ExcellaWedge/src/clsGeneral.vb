@@ -34,12 +34,12 @@ Friend Class clsGeneral
             clsGlobal.g_strFieldsFormatArr.Add(New clsOutputField("<ACCNO>"))
             clsGlobal.g_strFieldsFormatArr.Add(New clsOutputField("<VALUE>"))
 
-            Using strFormatFileStream As New System.IO.StreamReader(strFormatFilePath)
+            Using srFormatFile As New System.IO.StreamReader(strFormatFilePath)
                 ' The first line is the whole output layout, not a field row. On an empty file
                 ' ReadLine gives Nothing, and GetIndividualFormats then fails and logs.
-                clsGlobal.g_strFinalFormat = strFormatFileStream.ReadLine()
-                While Not strFormatFileStream.EndOfStream
-                    strFileIO = strFormatFileStream.ReadLine.Split(","c)
+                clsGlobal.g_strFinalFormat = srFormatFile.ReadLine()
+                While Not srFormatFile.EndOfStream
+                    strFileIO = srFormatFile.ReadLine.Split(","c)
                     objTempOutputField = Nothing
                     If Not strFileIO Is Nothing Then
                         ' Rows with a field count other than 16 or 17 are skipped. A 16-field row
