@@ -262,13 +262,13 @@ Public Class InspectionControl
 
                 'Define the various points and sizes
                 Dim pDestPoint As New Point(0, 0)
-                Dim pDestSize As New Size(m_bmpBackBuffer.Width, m_bmpBackBuffer.Height)
+                Dim szDestSize As New Size(m_bmpBackBuffer.Width, m_bmpBackBuffer.Height)
                 Dim pSourcePoint As Point
-                Dim pSourceSize As Size
+                Dim szSourceSize As Size
                 If m_zmMode = ZoomMode.FullView Then
                     'Cut out the top-left of the image
                     pSourcePoint = New Point(0, 0)
-                    pSourceSize = m_bmpBitmap.Size
+                    szSourceSize = m_bmpBitmap.Size
                 Else
                     'Cut out based on the pan values
                     pSourcePoint = New Point( _
@@ -278,7 +278,7 @@ Public Class InspectionControl
                     ' Along an axis where the image is larger, the source equals the client size,
                     ' giving a 1:1 copy. Where it is smaller, the whole axis is stretched. A
                     ' 1000x400 image in a 600x500 client copies 600x400 into 600x500.
-                    pSourceSize = New Size( _
+                    szSourceSize = New Size( _
                         m_bmpBitmap.Size.Width - m_pMaxPan.X, _
                         m_bmpBitmap.Size.Height - m_pMaxPan.Y _
                     )
@@ -287,8 +287,8 @@ Public Class InspectionControl
                 'Draw the image
                 g.DrawImage( _
                         m_bmpBitmap, _
-                    New Rectangle(pDestPoint, pDestSize), _
-                    New Rectangle(pSourcePoint, pSourceSize), _
+                    New Rectangle(pDestPoint, szDestSize), _
+                    New Rectangle(pSourcePoint, szSourceSize), _
                     GraphicsUnit.Pixel _
                 )
 
