@@ -2,7 +2,7 @@ Partial Class frmSettings
     Inherits System.Windows.Forms.Form
 
 #Region "Windows Form Designer generated code "
-    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponentPart4()
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeAifTabAndButtons()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSettings))
         Me.Label3.Size = New System.Drawing.Size(88, 13)
         Me.Label3.TabIndex = 119

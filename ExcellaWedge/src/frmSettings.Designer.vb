@@ -1068,10 +1068,10 @@ Partial Class frmSettings
         '
         Me.chkAddSerialToFileName.AutoSize = True
         Me.chkAddSerialToFileName.Location = New System.Drawing.Point(359, 118)
-        InitializeComponentPart2()
-        InitializeComponentPart3()
-        InitializeComponentPart4()
-        InitializeComponentPart5()
+        InitializeChequeTabs()
+        InitializeMsrToAppModeTabs()
+        InitializeAifTabAndButtons()
+        InitializeFormLayout()
     End Sub
 
 End Class

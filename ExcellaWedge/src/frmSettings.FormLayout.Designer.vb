@@ -2,7 +2,7 @@ Partial Friend Class frmSettings
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart5()
+    Private Sub InitializeFormLayout()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSettings))
         Me.UltraCheckEditor20.Text = "Removes Dashes"
         Me.UltraTextEditor6.Location = New System.Drawing.Point(267, 51)

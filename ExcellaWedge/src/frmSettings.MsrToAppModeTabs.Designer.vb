@@ -5,7 +5,7 @@ Partial Friend Class frmSettings
     Inherits System.Windows.Forms.Form
 #Region " Windows Form Designer generated code "
 
-    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponentPart3()
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeMsrToAppModeTabs()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSettings))
         Me.gprMSRFormat.Location = New System.Drawing.Point(6, 149)
         Me.gprMSRFormat.Name = "gprMSRFormat"
