@@ -1,4 +1,3 @@
-Imports VeldaNo.IniFile
 Imports System.Windows.Forms.DialogResult
 
 Partial Friend Class frmSettings

@@ -1,11 +1,7 @@
 Imports Microsoft.Win32
 Imports System.Drawing.Printing
 Imports System.IO
-Imports ExcellaWedge.DataTypeConversion
 Imports ExcellaWedge.clsSettings
-Imports ExcellaWedge.ConfigurationEnums
-Imports ExcellaWedge.CustomDesign
-Imports ExcellaWedge.MSRCustomDesign
 Imports System.Management
 
 Imports System.ComponentModel
