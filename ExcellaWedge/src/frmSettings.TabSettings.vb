@@ -191,33 +191,33 @@ Partial Friend Class frmSettings
 	''' Copies a chosen .imagesafe file into the predefined format folder and reloads the list. It
 	''' asks before replacing a file with the same name.
 	''' </summary>
-	Private Sub txtAddCustomDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddChequeCustomDesign.Click
-		Dim saveFile As New OpenFileDialog
+	Private Sub btnAddChequeCustomDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddChequeCustomDesign.Click
+		Dim openDialog As New OpenFileDialog
 		Dim myStream As Stream = Nothing
 		Try
-			saveFile = New OpenFileDialog
-			saveFile.Filter = "ImageSafe Format files (*.imagesafe)|*.imagesafe"
-			saveFile.FilterIndex = 1
-			saveFile.InitialDirectory = "C:\"
-			saveFile.RestoreDirectory = True
-			If (saveFile.ShowDialog() = DialogResult.OK) Then
+			openDialog = New OpenFileDialog
+			openDialog.Filter = "ImageSafe Format files (*.imagesafe)|*.imagesafe"
+			openDialog.FilterIndex = 1
+			openDialog.InitialDirectory = "C:\"
+			openDialog.RestoreDirectory = True
+			If (openDialog.ShowDialog() = DialogResult.OK) Then
 				' The file is opened and closed straight away. If it cannot be opened, the error
 				' goes to the Catch block and nothing is copied.
-				myStream = saveFile.OpenFile
+				myStream = openDialog.OpenFile
 				If (myStream IsNot Nothing) Then
 					myStream.Close()
 				End If
 				' The name "Format.imagesafe" is rejected. Equals is case-sensitive, so other
 				' casings of that name pass.
-				If Not saveFile.SafeFileName.Equals("Format.imagesafe") Then
-					If IO.File.Exists(IO.Path.Combine(g_strPredefinedFormatPath, saveFile.SafeFileName)) Then
+				If Not openDialog.SafeFileName.Equals("Format.imagesafe") Then
+					If IO.File.Exists(IO.Path.Combine(g_strPredefinedFormatPath, openDialog.SafeFileName)) Then
 						If MsgBox("Custom Design is already existed. Do you want to replace it?", vbYesNo, "Adding New Custom Design") = MsgBoxResult.Yes Then
 							' Overwrite is only reached after the user answers Yes.
-							IO.File.Copy(saveFile.FileName, IO.Path.Combine(g_strPredefinedFormatPath, saveFile.SafeFileName), True)
+							IO.File.Copy(openDialog.FileName, IO.Path.Combine(g_strPredefinedFormatPath, openDialog.SafeFileName), True)
 							GetPredefinedFormats()
 						End If
 					Else
-						IO.File.Copy(saveFile.FileName, IO.Path.Combine(g_strPredefinedFormatPath, saveFile.SafeFileName), True)
+						IO.File.Copy(openDialog.FileName, IO.Path.Combine(g_strPredefinedFormatPath, openDialog.SafeFileName), True)
 						GetPredefinedFormats()
 					End If
 				Else
@@ -234,28 +234,28 @@ Partial Friend Class frmSettings
 	''' <summary>
 	''' Same flow as the cheque design import, but it uses the MSR format folder and list.
 	''' </summary>
-	Private Sub txtAddMSRCustomDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddMSRCustomDesign.Click
-		Dim saveFile As New OpenFileDialog
+	Private Sub btnAddMSRCustomDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddMSRCustomDesign.Click
+		Dim openDialog As New OpenFileDialog
 		Dim myStream As Stream = Nothing
 		Try
-			saveFile = New OpenFileDialog
-			saveFile.Filter = "ImageSafe Format files (*.imagesafe)|*.imagesafe"
-			saveFile.FilterIndex = 1
-			saveFile.InitialDirectory = "C:\"
-			saveFile.RestoreDirectory = True
-			If (saveFile.ShowDialog() = DialogResult.OK) Then
-				myStream = saveFile.OpenFile
+			openDialog = New OpenFileDialog
+			openDialog.Filter = "ImageSafe Format files (*.imagesafe)|*.imagesafe"
+			openDialog.FilterIndex = 1
+			openDialog.InitialDirectory = "C:\"
+			openDialog.RestoreDirectory = True
+			If (openDialog.ShowDialog() = DialogResult.OK) Then
+				myStream = openDialog.OpenFile
 				If (myStream IsNot Nothing) Then
 					myStream.Close()
 				End If
-				If Not saveFile.SafeFileName.Equals("Format.imagesafe") Then
-					If IO.File.Exists(IO.Path.Combine(g_strPredefinedMSRFormatPath, saveFile.SafeFileName)) Then
+				If Not openDialog.SafeFileName.Equals("Format.imagesafe") Then
+					If IO.File.Exists(IO.Path.Combine(g_strPredefinedMSRFormatPath, openDialog.SafeFileName)) Then
 						If MsgBox("MSR Custom Design is already existed. Do you want to replace it?", vbYesNo, "Adding New MSR Custom Design") = MsgBoxResult.Yes Then
-							IO.File.Copy(saveFile.FileName, IO.Path.Combine(g_strPredefinedMSRFormatPath, saveFile.SafeFileName), True)
+							IO.File.Copy(openDialog.FileName, IO.Path.Combine(g_strPredefinedMSRFormatPath, openDialog.SafeFileName), True)
 							GetPredefinedMSRFormats()
 						End If
 					Else
-						IO.File.Copy(saveFile.FileName, IO.Path.Combine(g_strPredefinedMSRFormatPath, saveFile.SafeFileName), True)
+						IO.File.Copy(openDialog.FileName, IO.Path.Combine(g_strPredefinedMSRFormatPath, openDialog.SafeFileName), True)
 						GetPredefinedMSRFormats()
 					End If
 				Else
