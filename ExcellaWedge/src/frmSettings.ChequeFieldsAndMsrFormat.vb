@@ -473,10 +473,10 @@ Partial Friend Class frmSettings
             ' NumericUpDown.Value throws ArgumentOutOfRangeException when the number is outside
             ' the control's Minimum and Maximum. The stored trims and tab count must fit those
             ' ranges.
-            Me.nudMsrTrimStart.Value = CDec(clsGlobal.g_objMSR.CardNumberTrimStart)
-            Me.nudMsrTrimEnd.Value = CDec(clsGlobal.g_objMSR.CardNumberTrimEnd)
+            Me.nudMsrTrimStart.Value = clsGlobal.g_objMSR.CardNumberTrimStart
+            Me.nudMsrTrimEnd.Value = clsGlobal.g_objMSR.CardNumberTrimEnd
 
-            Me.nudMsrSplitPanTabs.Value = CDec(clsGlobal.g_objMSR.SplitPanTabs)
+            Me.nudMsrSplitPanTabs.Value = clsGlobal.g_objMSR.SplitPanTabs
 
 
         End If
@@ -493,7 +493,7 @@ Partial Friend Class frmSettings
             arrF = objD.GetFiles("*.imagesafe") 'Return a list of the format files in the folder
             ' Populate the arraylist with files excluding all the files that are not required
 
-            ItemList = New ArrayList(CInt(arrF.Length))
+            ItemList = New ArrayList(arrF.Length)
 
             Me.cboPredefinedMSRFormats.Items.Clear()
 
@@ -708,7 +708,7 @@ Partial Friend Class frmSettings
 
     Private Sub btnRemoveSTX_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemoveSTX.Click
 
-        Dim arrCustomFormat As New ArrayList(2), strPreFormat As String = "", strPostFormat As String = "", strTempFormat As String = ""
+        Dim strPreFormat As String = "", strPostFormat As String = "", strTempFormat As String = ""
         Dim intIndex As Integer = 0, intSTXIndex As Integer = 0
 
         Try

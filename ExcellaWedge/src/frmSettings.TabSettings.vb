@@ -16,7 +16,6 @@ Partial Friend Class frmSettings
 	''' and carries that change into the final format.
 	''' </summary>
 	Private Sub btnRemoveETX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveETX.Click
-		Dim arr As New ArrayList(2)
 		Dim strLeft As String = ""
 		Dim strRight As String = ""
 		Dim strOutput As String = ""
@@ -420,10 +419,9 @@ Partial Friend Class frmSettings
 
 
 	Private Sub LoadScanningSettings()
-		Dim thisRes As Integer = Settings.ScanningResolution
 		' Only 100 and 200 are offered. Any other stored resolution shows as 100 and is saved back
 		' as 100 on the next save.
-		Select Case thisRes
+		Select Case Settings.ScanningResolution
 			Case 100
 				cbImageResolution.SelectedIndex = 0
 			Case 200
