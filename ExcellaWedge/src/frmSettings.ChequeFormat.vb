@@ -125,11 +125,11 @@ Partial Friend Class frmSettings
                         txtFillChar.Text = objFormatFld.FillChar.ToString
 
                         'Fill Direction
-                        If objFormatFld.FillDirection = 0 Then
+                        If objFormatFld.FillDirection = Direction.Left Then
                             radFillLeft.Checked = True
-                        ElseIf objFormatFld.FillDirection = 1 Then
+                        ElseIf objFormatFld.FillDirection = Direction.Right Then
                             radFillRight.Checked = True
-                        ElseIf objFormatFld.FillDirection = 2 Then
+                        ElseIf objFormatFld.FillDirection = Direction.Both Then
                             radFillBoth.Checked = True
                         Else
                             ' Any other code leaves no direction selected.
@@ -482,11 +482,11 @@ Partial Friend Class frmSettings
 
                         'Fill Direction
                         If radFillLeft.Checked Then
-                            objFormatFld.FillDirection = 0 'Left
+                            objFormatFld.FillDirection = Direction.Left
                         ElseIf radFillRight.Checked Then
-                            objFormatFld.FillDirection = 1 'Right
+                            objFormatFld.FillDirection = Direction.Right
                         ElseIf radFillBoth.Checked Then
-                            objFormatFld.FillDirection = 2 'Both
+                            objFormatFld.FillDirection = Direction.Both
                         End If
                     Else
                         ' Disabled options still get fixed values, so every saved line has all its
@@ -571,11 +571,11 @@ Partial Friend Class frmSettings
 
                         'Fill Direction
                         If radFillLeft.Checked Then
-                            objFormatFld.FillDirection = 0 'Left
+                            objFormatFld.FillDirection = Direction.Left
                         ElseIf radFillRight.Checked Then
-                            objFormatFld.FillDirection = 1 'Right
+                            objFormatFld.FillDirection = Direction.Right
                         ElseIf radFillBoth.Checked Then
-                            objFormatFld.FillDirection = 2 'Both
+                            objFormatFld.FillDirection = Direction.Both
                         End If
                     Else
                         objFormatFld.IsFill = False
@@ -657,11 +657,11 @@ Partial Friend Class frmSettings
 
                         'Fill Direction
                         If radFillLeft.Checked Then
-                            objFormatFld.FillDirection = 0 'Left
+                            objFormatFld.FillDirection = Direction.Left
                         ElseIf radFillRight.Checked Then
-                            objFormatFld.FillDirection = 1 'Right
+                            objFormatFld.FillDirection = Direction.Right
                         ElseIf radFillBoth.Checked Then
-                            objFormatFld.FillDirection = 2 'Both
+                            objFormatFld.FillDirection = Direction.Both
                         End If
                     Else
                         objFormatFld.IsFill = False
@@ -743,11 +743,11 @@ Partial Friend Class frmSettings
 
                         'Fill Direction
                         If radFillLeft.Checked Then
-                            objFormatFld.FillDirection = 0 'Left
+                            objFormatFld.FillDirection = Direction.Left
                         ElseIf radFillRight.Checked Then
-                            objFormatFld.FillDirection = 1 'Right
+                            objFormatFld.FillDirection = Direction.Right
                         ElseIf radFillBoth.Checked Then
-                            objFormatFld.FillDirection = 2 'Both
+                            objFormatFld.FillDirection = Direction.Both
                         End If
                     Else
                         objFormatFld.IsFill = False
