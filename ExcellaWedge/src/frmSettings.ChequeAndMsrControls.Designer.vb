@@ -40,10 +40,10 @@ Partial Class frmSettings
     Friend WithEvents lblAccNoFormat As System.Windows.Forms.Label
     Friend WithEvents grpImage As System.Windows.Forms.GroupBox
     Friend WithEvents txtImageFileName As System.Windows.Forms.TextBox
-    Friend WithEvents UltraLabel9 As System.Windows.Forms.Label
+    Friend WithEvents lblImageFileName As System.Windows.Forms.Label
     Friend WithEvents btnImagePath As System.Windows.Forms.Button
     Friend WithEvents txtImagePath As System.Windows.Forms.TextBox
-    Friend WithEvents UltraLabel8 As System.Windows.Forms.Label
+    Friend WithEvents lblImagePath As System.Windows.Forms.Label
     Friend WithEvents btnDownAccNo As System.Windows.Forms.Button
     Friend WithEvents grpAccNoPreSuf As System.Windows.Forms.GroupBox
     Friend WithEvents radPrefixAccNo As System.Windows.Forms.RadioButton

@@ -18,17 +18,17 @@ Partial Class frmSettings
     Friend WithEvents lblBSB As System.Windows.Forms.Label
     Friend WithEvents grpFieldSettings As System.Windows.Forms.GroupBox
     Friend WithEvents txtFormatsBetweenSplits As System.Windows.Forms.TextBox
-    Friend WithEvents UltraLabel2 As System.Windows.Forms.Label
+    Friend WithEvents lblFormatsBetweenSplits As System.Windows.Forms.Label
     Friend WithEvents txtSplitChar As System.Windows.Forms.TextBox
     Friend WithEvents txtNewChar As System.Windows.Forms.TextBox
     Friend WithEvents lblSplitChar As System.Windows.Forms.Label
-    Friend WithEvents UltraLabel5 As System.Windows.Forms.Label
+    Friend WithEvents lblNewChar As System.Windows.Forms.Label
     Friend WithEvents chkSplit As System.Windows.Forms.CheckBox
     Friend WithEvents txtOldChar As System.Windows.Forms.TextBox
-    Friend WithEvents UltraLabel7 As System.Windows.Forms.Label
+    Friend WithEvents lblOldChar As System.Windows.Forms.Label
     Friend WithEvents chkReplace As System.Windows.Forms.CheckBox
     Friend WithEvents chkRemoveChar As System.Windows.Forms.CheckBox
-    Friend WithEvents UltraGroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents grpFillDirection As System.Windows.Forms.GroupBox
     Friend WithEvents radFillLeft As System.Windows.Forms.RadioButton
     Friend WithEvents radFillRight As System.Windows.Forms.RadioButton
     Friend WithEvents radFillBoth As System.Windows.Forms.RadioButton
@@ -41,7 +41,7 @@ Partial Class frmSettings
     Friend WithEvents lblFillLength As System.Windows.Forms.Label
     Friend WithEvents chkFill As System.Windows.Forms.CheckBox
     Friend WithEvents txtMaxLength As System.Windows.Forms.TextBox
-    Friend WithEvents UltraLabel6 As System.Windows.Forms.Label
+    Friend WithEvents lblMaxLength As System.Windows.Forms.Label
     Friend WithEvents fbdBrowse As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents lblResult As System.Windows.Forms.Label
     Friend WithEvents tpTimingSettings As System.Windows.Forms.TabPage

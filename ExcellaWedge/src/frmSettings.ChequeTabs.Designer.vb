@@ -17,22 +17,22 @@ Partial Class frmSettings
         Me.txtBackImageSuffix.Size = New System.Drawing.Size(94, 21)
         Me.txtBackImageSuffix.TabIndex = 67
         Me.txtBackImageSuffix.Text = "_BACK"
-        Me.UltraLabel30.Location = New System.Drawing.Point(188, 72)
-        Me.UltraLabel30.Name = "UltraLabel30"
-        Me.UltraLabel30.Size = New System.Drawing.Size(108, 19)
-        Me.UltraLabel30.TabIndex = 66
-        Me.UltraLabel30.Text = "Back Image Suffix"
+        Me.lblBackImageSuffix.Location = New System.Drawing.Point(188, 72)
+        Me.lblBackImageSuffix.Name = "lblBackImageSuffix"
+        Me.lblBackImageSuffix.Size = New System.Drawing.Size(108, 19)
+        Me.lblBackImageSuffix.TabIndex = 66
+        Me.lblBackImageSuffix.Text = "Back Image Suffix"
         Me.txtFrontImageSuffix.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtFrontImageSuffix.Location = New System.Drawing.Point(59, 91)
         Me.txtFrontImageSuffix.Name = "txtFrontImageSuffix"
         Me.txtFrontImageSuffix.Size = New System.Drawing.Size(94, 21)
         Me.txtFrontImageSuffix.TabIndex = 65
         Me.txtFrontImageSuffix.Text = "_FRONT"
-        Me.UltraLabel29.Location = New System.Drawing.Point(56, 72)
-        Me.UltraLabel29.Name = "UltraLabel29"
-        Me.UltraLabel29.Size = New System.Drawing.Size(108, 19)
-        Me.UltraLabel29.TabIndex = 64
-        Me.UltraLabel29.Text = "Front Image Suffix"
+        Me.lblFrontImageSuffix.Location = New System.Drawing.Point(56, 72)
+        Me.lblFrontImageSuffix.Name = "lblFrontImageSuffix"
+        Me.lblFrontImageSuffix.Size = New System.Drawing.Size(108, 19)
+        Me.lblFrontImageSuffix.TabIndex = 64
+        Me.lblFrontImageSuffix.Text = "Front Image Suffix"
         Me.chkAddTimeToFileName.AutoSize = True
         Me.chkAddTimeToFileName.Checked = True
         Me.chkAddTimeToFileName.CheckState = System.Windows.Forms.CheckState.Checked
@@ -80,11 +80,11 @@ Partial Class frmSettings
         Me.txtImageFileName.Name = "txtImageFileName"
         Me.txtImageFileName.Size = New System.Drawing.Size(612, 21)
         Me.txtImageFileName.TabIndex = 53
-        Me.UltraLabel9.Location = New System.Drawing.Point(12, 49)
-        Me.UltraLabel9.Name = "UltraLabel9"
-        Me.UltraLabel9.Size = New System.Drawing.Size(41, 23)
-        Me.UltraLabel9.TabIndex = 52
-        Me.UltraLabel9.Text = "Name"
+        Me.lblImageFileName.Location = New System.Drawing.Point(12, 49)
+        Me.lblImageFileName.Name = "lblImageFileName"
+        Me.lblImageFileName.Size = New System.Drawing.Size(41, 23)
+        Me.lblImageFileName.TabIndex = 52
+        Me.lblImageFileName.Text = "Name"
         Me.btnImagePath.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnImagePath.Location = New System.Drawing.Point(677, 21)
         Me.btnImagePath.Name = "btnImagePath"
@@ -99,11 +99,11 @@ Partial Class frmSettings
         Me.txtImagePath.Name = "txtImagePath"
         Me.txtImagePath.Size = New System.Drawing.Size(612, 21)
         Me.txtImagePath.TabIndex = 50
-        Me.UltraLabel8.Location = New System.Drawing.Point(12, 23)
-        Me.UltraLabel8.Name = "UltraLabel8"
-        Me.UltraLabel8.Size = New System.Drawing.Size(41, 23)
-        Me.UltraLabel8.TabIndex = 0
-        Me.UltraLabel8.Text = "Path"
+        Me.lblImagePath.Location = New System.Drawing.Point(12, 23)
+        Me.lblImagePath.Name = "lblImagePath"
+        Me.lblImagePath.Size = New System.Drawing.Size(41, 23)
+        Me.lblImagePath.TabIndex = 0
+        Me.lblImagePath.Text = "Path"
         Me.txtOutput.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtOutput.BackColor = System.Drawing.Color.White
@@ -530,15 +530,15 @@ Partial Class frmSettings
         Me.grpFieldSettings.Controls.Add(Me.lblSplitChar)
         Me.grpFieldSettings.Controls.Add(Me.chkSplit)
         Me.grpFieldSettings.Controls.Add(Me.txtFormatsBetweenSplits)
-        Me.grpFieldSettings.Controls.Add(Me.UltraLabel2)
+        Me.grpFieldSettings.Controls.Add(Me.lblFormatsBetweenSplits)
         Me.grpFieldSettings.Controls.Add(Me.txtSplitChar)
         Me.grpFieldSettings.Controls.Add(Me.txtNewChar)
-        Me.grpFieldSettings.Controls.Add(Me.UltraLabel5)
+        Me.grpFieldSettings.Controls.Add(Me.lblNewChar)
         Me.grpFieldSettings.Controls.Add(Me.txtOldChar)
-        Me.grpFieldSettings.Controls.Add(Me.UltraLabel7)
+        Me.grpFieldSettings.Controls.Add(Me.lblOldChar)
         Me.grpFieldSettings.Controls.Add(Me.chkReplace)
         Me.grpFieldSettings.Controls.Add(Me.chkRemoveChar)
-        Me.grpFieldSettings.Controls.Add(Me.UltraGroupBox3)
+        Me.grpFieldSettings.Controls.Add(Me.grpFillDirection)
         Me.grpFieldSettings.Controls.Add(Me.chkRemoveLeadingZero)
         Me.grpFieldSettings.Controls.Add(Me.chkRemoveSpace)
         Me.grpFieldSettings.Controls.Add(Me.chkRemoveDash)
@@ -548,7 +548,7 @@ Partial Class frmSettings
         Me.grpFieldSettings.Controls.Add(Me.lblFillLength)
         Me.grpFieldSettings.Controls.Add(Me.chkFill)
         Me.grpFieldSettings.Controls.Add(Me.txtMaxLength)
-        Me.grpFieldSettings.Controls.Add(Me.UltraLabel6)
+        Me.grpFieldSettings.Controls.Add(Me.lblMaxLength)
         Me.grpFieldSettings.Enabled = False
         Me.grpFieldSettings.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.grpFieldSettings.Location = New System.Drawing.Point(150, 420)
@@ -584,11 +584,11 @@ Partial Class frmSettings
         Me.txtFormatsBetweenSplits.Name = "txtFormatsBetweenSplits"
         Me.txtFormatsBetweenSplits.Size = New System.Drawing.Size(219, 21)
         Me.txtFormatsBetweenSplits.TabIndex = 64
-        Me.UltraLabel2.Location = New System.Drawing.Point(469, 75)
-        Me.UltraLabel2.Name = "UltraLabel2"
-        Me.UltraLabel2.Size = New System.Drawing.Size(220, 18)
-        Me.UltraLabel2.TabIndex = 63
-        Me.UltraLabel2.Text = "Formats between (<Format> i.e <9>)"
+        Me.lblFormatsBetweenSplits.Location = New System.Drawing.Point(469, 75)
+        Me.lblFormatsBetweenSplits.Name = "lblFormatsBetweenSplits"
+        Me.lblFormatsBetweenSplits.Size = New System.Drawing.Size(220, 18)
+        Me.lblFormatsBetweenSplits.TabIndex = 63
+        Me.lblFormatsBetweenSplits.Text = "Formats between (<Format> i.e <9>)"
         Me.txtSplitChar.Location = New System.Drawing.Point(469, 51)
         Me.txtSplitChar.MaxLength = 3
         Me.txtSplitChar.Name = "txtSplitChar"
@@ -599,21 +599,21 @@ Partial Class frmSettings
         Me.txtNewChar.Name = "txtNewChar"
         Me.txtNewChar.Size = New System.Drawing.Size(68, 21)
         Me.txtNewChar.TabIndex = 60
-        Me.UltraLabel5.Location = New System.Drawing.Point(377, 75)
-        Me.UltraLabel5.Name = "UltraLabel5"
-        Me.UltraLabel5.Size = New System.Drawing.Size(60, 18)
-        Me.UltraLabel5.TabIndex = 59
-        Me.UltraLabel5.Text = "New Char"
+        Me.lblNewChar.Location = New System.Drawing.Point(377, 75)
+        Me.lblNewChar.Name = "lblNewChar"
+        Me.lblNewChar.Size = New System.Drawing.Size(60, 18)
+        Me.lblNewChar.TabIndex = 59
+        Me.lblNewChar.Text = "New Char"
         Me.txtOldChar.Location = New System.Drawing.Point(379, 51)
         Me.txtOldChar.MaxLength = 3
         Me.txtOldChar.Name = "txtOldChar"
         Me.txtOldChar.Size = New System.Drawing.Size(68, 21)
         Me.txtOldChar.TabIndex = 58
-        Me.UltraLabel7.Location = New System.Drawing.Point(377, 35)
-        Me.UltraLabel7.Name = "UltraLabel7"
-        Me.UltraLabel7.Size = New System.Drawing.Size(86, 18)
-        Me.UltraLabel7.TabIndex = 57
-        Me.UltraLabel7.Text = "Old Char"
+        Me.lblOldChar.Location = New System.Drawing.Point(377, 35)
+        Me.lblOldChar.Name = "lblOldChar"
+        Me.lblOldChar.Size = New System.Drawing.Size(86, 18)
+        Me.lblOldChar.TabIndex = 57
+        Me.lblOldChar.Text = "Old Char"
         Me.chkReplace.Location = New System.Drawing.Point(379, 12)
         Me.chkReplace.Name = "chkReplace"
         Me.chkReplace.Size = New System.Drawing.Size(73, 29)
@@ -624,15 +624,15 @@ Partial Class frmSettings
         Me.chkRemoveChar.Size = New System.Drawing.Size(163, 22)
         Me.chkRemoveChar.TabIndex = 55
         Me.chkRemoveChar.Text = "Removes Chars"
-        Me.UltraGroupBox3.Controls.Add(Me.radFillLeft)
-        Me.UltraGroupBox3.Controls.Add(Me.radFillRight)
-        Me.UltraGroupBox3.Controls.Add(Me.radFillBoth)
-        Me.UltraGroupBox3.Location = New System.Drawing.Point(186, 74)
-        Me.UltraGroupBox3.Name = "UltraGroupBox3"
-        Me.UltraGroupBox3.Size = New System.Drawing.Size(149, 85)
-        Me.UltraGroupBox3.TabIndex = 54
-        Me.UltraGroupBox3.TabStop = False
-        Me.UltraGroupBox3.Text = "Fill Direction"
+        Me.grpFillDirection.Controls.Add(Me.radFillLeft)
+        Me.grpFillDirection.Controls.Add(Me.radFillRight)
+        Me.grpFillDirection.Controls.Add(Me.radFillBoth)
+        Me.grpFillDirection.Location = New System.Drawing.Point(186, 74)
+        Me.grpFillDirection.Name = "grpFillDirection"
+        Me.grpFillDirection.Size = New System.Drawing.Size(149, 85)
+        Me.grpFillDirection.TabIndex = 54
+        Me.grpFillDirection.TabStop = False
+        Me.grpFillDirection.Text = "Fill Direction"
         Me.radFillLeft.AutoSize = True
         Me.radFillLeft.Location = New System.Drawing.Point(6, 23)
         Me.radFillLeft.Name = "radFillLeft"
@@ -699,11 +699,11 @@ Partial Class frmSettings
         Me.txtMaxLength.Name = "txtMaxLength"
         Me.txtMaxLength.Size = New System.Drawing.Size(68, 21)
         Me.txtMaxLength.TabIndex = 38
-        Me.UltraLabel6.Location = New System.Drawing.Point(10, 16)
-        Me.UltraLabel6.Name = "UltraLabel6"
-        Me.UltraLabel6.Size = New System.Drawing.Size(74, 18)
-        Me.UltraLabel6.TabIndex = 37
-        Me.UltraLabel6.Text = "Max Length"
+        Me.lblMaxLength.Location = New System.Drawing.Point(10, 16)
+        Me.lblMaxLength.Name = "lblMaxLength"
+        Me.lblMaxLength.Size = New System.Drawing.Size(74, 18)
+        Me.lblMaxLength.TabIndex = 37
+        Me.lblMaxLength.Text = "Max Length"
         Me.tpChequePrinting.BackColor = System.Drawing.Color.White
         Me.tpChequePrinting.Controls.Add(Me.gbChequePrintingVariables)
         Me.tpChequePrinting.Controls.Add(Me.gbChequePrintingBack)

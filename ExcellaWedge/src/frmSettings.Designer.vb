@@ -53,19 +53,19 @@ Partial Class frmSettings
         Me.chkAddScanNumberToFileName = New System.Windows.Forms.CheckBox
         Me.chkAddSerialToFileName = New System.Windows.Forms.CheckBox
         Me.txtBackImageSuffix = New System.Windows.Forms.TextBox
-        Me.UltraLabel30 = New System.Windows.Forms.Label
+        Me.lblBackImageSuffix = New System.Windows.Forms.Label
         Me.txtFrontImageSuffix = New System.Windows.Forms.TextBox
-        Me.UltraLabel29 = New System.Windows.Forms.Label
+        Me.lblFrontImageSuffix = New System.Windows.Forms.Label
         Me.chkAddTimeToFileName = New System.Windows.Forms.CheckBox
         Me.chkAddDateToFileName = New System.Windows.Forms.CheckBox
         Me.chkAddAccNo = New System.Windows.Forms.CheckBox
         Me.chkAddBsbNo = New System.Windows.Forms.CheckBox
         Me.chkAddChequeNo = New System.Windows.Forms.CheckBox
         Me.txtImageFileName = New System.Windows.Forms.TextBox
-        Me.UltraLabel9 = New System.Windows.Forms.Label
+        Me.lblImageFileName = New System.Windows.Forms.Label
         Me.btnImagePath = New System.Windows.Forms.Button
         Me.txtImagePath = New System.Windows.Forms.TextBox
-        Me.UltraLabel8 = New System.Windows.Forms.Label
+        Me.lblImagePath = New System.Windows.Forms.Label
         Me.txtOutput = New System.Windows.Forms.TextBox
         Me.grpFinalPreSuf = New System.Windows.Forms.GroupBox
         Me.radPrefixFinal = New System.Windows.Forms.RadioButton
@@ -129,15 +129,15 @@ Partial Class frmSettings
         Me.lblSplitChar = New System.Windows.Forms.Label
         Me.chkSplit = New System.Windows.Forms.CheckBox
         Me.txtFormatsBetweenSplits = New System.Windows.Forms.TextBox
-        Me.UltraLabel2 = New System.Windows.Forms.Label
+        Me.lblFormatsBetweenSplits = New System.Windows.Forms.Label
         Me.txtSplitChar = New System.Windows.Forms.TextBox
         Me.txtNewChar = New System.Windows.Forms.TextBox
-        Me.UltraLabel5 = New System.Windows.Forms.Label
+        Me.lblNewChar = New System.Windows.Forms.Label
         Me.txtOldChar = New System.Windows.Forms.TextBox
-        Me.UltraLabel7 = New System.Windows.Forms.Label
+        Me.lblOldChar = New System.Windows.Forms.Label
         Me.chkReplace = New System.Windows.Forms.CheckBox
         Me.chkRemoveChar = New System.Windows.Forms.CheckBox
-        Me.UltraGroupBox3 = New System.Windows.Forms.GroupBox
+        Me.grpFillDirection = New System.Windows.Forms.GroupBox
         Me.radFillLeft = New System.Windows.Forms.RadioButton
         Me.radFillRight = New System.Windows.Forms.RadioButton
         Me.radFillBoth = New System.Windows.Forms.RadioButton
@@ -150,7 +150,7 @@ Partial Class frmSettings
         Me.lblFillLength = New System.Windows.Forms.Label
         Me.chkFill = New System.Windows.Forms.CheckBox
         Me.txtMaxLength = New System.Windows.Forms.TextBox
-        Me.UltraLabel6 = New System.Windows.Forms.Label
+        Me.lblMaxLength = New System.Windows.Forms.Label
         Me.tpChequePrinting = New System.Windows.Forms.TabPage
         Me.gbChequePrintingVariables = New System.Windows.Forms.GroupBox
         Me.lblChequePrintingFormatRefLabel = New System.Windows.Forms.Label
@@ -289,9 +289,9 @@ Partial Class frmSettings
         Me.txtConfirmPass = New System.Windows.Forms.TextBox
         Me.txtNewPass = New System.Windows.Forms.TextBox
         Me.txtOldPass = New System.Windows.Forms.TextBox
-        Me.UltraLabel13 = New System.Windows.Forms.Label
-        Me.UltraLabel10 = New System.Windows.Forms.Label
-        Me.UltraLabel12 = New System.Windows.Forms.Label
+        Me.lblConfirmPass = New System.Windows.Forms.Label
+        Me.lblNewPass = New System.Windows.Forms.Label
+        Me.lblOldPass = New System.Windows.Forms.Label
         Me.tpAppModeSettings = New System.Windows.Forms.TabPage
         Me.gbAppMode = New System.Windows.Forms.GroupBox
         Me.Label4 = New System.Windows.Forms.Label
@@ -466,7 +466,7 @@ Partial Class frmSettings
         Me.grpBSBPreSuf.SuspendLayout()
         Me.grpCheqNoPreSuf.SuspendLayout()
         Me.grpFieldSettings.SuspendLayout()
-        Me.UltraGroupBox3.SuspendLayout()
+        Me.grpFillDirection.SuspendLayout()
         Me.tpChequePrinting.SuspendLayout()
         Me.gbChequePrintingVariables.SuspendLayout()
         Me.gbChequePrintingBack.SuspendLayout()
@@ -1034,19 +1034,19 @@ Partial Class frmSettings
         Me.grpImage.Controls.Add(Me.chkAddScanNumberToFileName)
         Me.grpImage.Controls.Add(Me.chkAddSerialToFileName)
         Me.grpImage.Controls.Add(Me.txtBackImageSuffix)
-        Me.grpImage.Controls.Add(Me.UltraLabel30)
+        Me.grpImage.Controls.Add(Me.lblBackImageSuffix)
         Me.grpImage.Controls.Add(Me.txtFrontImageSuffix)
-        Me.grpImage.Controls.Add(Me.UltraLabel29)
+        Me.grpImage.Controls.Add(Me.lblFrontImageSuffix)
         Me.grpImage.Controls.Add(Me.chkAddTimeToFileName)
         Me.grpImage.Controls.Add(Me.chkAddDateToFileName)
         Me.grpImage.Controls.Add(Me.chkAddAccNo)
         Me.grpImage.Controls.Add(Me.chkAddBsbNo)
         Me.grpImage.Controls.Add(Me.chkAddChequeNo)
         Me.grpImage.Controls.Add(Me.txtImageFileName)
-        Me.grpImage.Controls.Add(Me.UltraLabel9)
+        Me.grpImage.Controls.Add(Me.lblImageFileName)
         Me.grpImage.Controls.Add(Me.btnImagePath)
         Me.grpImage.Controls.Add(Me.txtImagePath)
-        Me.grpImage.Controls.Add(Me.UltraLabel8)
+        Me.grpImage.Controls.Add(Me.lblImagePath)
         Me.grpImage.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.grpImage.Location = New System.Drawing.Point(13, 259)
         Me.grpImage.Name = "grpImage"

@@ -1101,9 +1101,9 @@ Partial Friend Class frmSettings
         Me.gbPassword.Controls.Add(Me.txtConfirmPass)
         Me.gbPassword.Controls.Add(Me.txtNewPass)
         Me.gbPassword.Controls.Add(Me.txtOldPass)
-        Me.gbPassword.Controls.Add(Me.UltraLabel13)
-        Me.gbPassword.Controls.Add(Me.UltraLabel10)
-        Me.gbPassword.Controls.Add(Me.UltraLabel12)
+        Me.gbPassword.Controls.Add(Me.lblConfirmPass)
+        Me.gbPassword.Controls.Add(Me.lblNewPass)
+        Me.gbPassword.Controls.Add(Me.lblOldPass)
         Me.gbPassword.Location = New System.Drawing.Point(6, 6)
         Me.gbPassword.Name = "gbPassword"
         Me.gbPassword.Size = New System.Drawing.Size(960, 173)
@@ -1135,32 +1135,32 @@ Partial Friend Class frmSettings
         Me.txtOldPass.Size = New System.Drawing.Size(304, 20)
         Me.txtOldPass.TabIndex = 58
         '
-        'UltraLabel13
+        'lblConfirmPass
         '
-        Me.UltraLabel13.AutoSize = True
-        Me.UltraLabel13.Location = New System.Drawing.Point(15, 115)
-        Me.UltraLabel13.Name = "UltraLabel13"
-        Me.UltraLabel13.Size = New System.Drawing.Size(116, 13)
-        Me.UltraLabel13.TabIndex = 57
-        Me.UltraLabel13.Text = "Confirm New Password"
+        Me.lblConfirmPass.AutoSize = True
+        Me.lblConfirmPass.Location = New System.Drawing.Point(15, 115)
+        Me.lblConfirmPass.Name = "lblConfirmPass"
+        Me.lblConfirmPass.Size = New System.Drawing.Size(116, 13)
+        Me.lblConfirmPass.TabIndex = 57
+        Me.lblConfirmPass.Text = "Confirm New Password"
         '
-        'UltraLabel10
+        'lblNewPass
         '
-        Me.UltraLabel10.AutoSize = True
-        Me.UltraLabel10.Location = New System.Drawing.Point(15, 75)
-        Me.UltraLabel10.Name = "UltraLabel10"
-        Me.UltraLabel10.Size = New System.Drawing.Size(78, 13)
-        Me.UltraLabel10.TabIndex = 55
-        Me.UltraLabel10.Text = "New Password"
+        Me.lblNewPass.AutoSize = True
+        Me.lblNewPass.Location = New System.Drawing.Point(15, 75)
+        Me.lblNewPass.Name = "lblNewPass"
+        Me.lblNewPass.Size = New System.Drawing.Size(78, 13)
+        Me.lblNewPass.TabIndex = 55
+        Me.lblNewPass.Text = "New Password"
         '
-        'UltraLabel12
+        'lblOldPass
         '
-        Me.UltraLabel12.AutoSize = True
-        Me.UltraLabel12.Location = New System.Drawing.Point(15, 37)
-        Me.UltraLabel12.Name = "UltraLabel12"
-        Me.UltraLabel12.Size = New System.Drawing.Size(72, 13)
-        Me.UltraLabel12.TabIndex = 52
-        Me.UltraLabel12.Text = "Old Password"
+        Me.lblOldPass.AutoSize = True
+        Me.lblOldPass.Location = New System.Drawing.Point(15, 37)
+        Me.lblOldPass.Name = "lblOldPass"
+        Me.lblOldPass.Size = New System.Drawing.Size(72, 13)
+        Me.lblOldPass.TabIndex = 52
+        Me.lblOldPass.Text = "Old Password"
         '
         'tpAppModeSettings
         '

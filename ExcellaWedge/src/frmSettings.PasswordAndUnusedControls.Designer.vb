@@ -1,9 +1,9 @@
 Partial Class frmSettings
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents UltraLabel13 As System.Windows.Forms.Label
-    Friend WithEvents UltraLabel10 As System.Windows.Forms.Label
-    Friend WithEvents UltraLabel12 As System.Windows.Forms.Label
+    Friend WithEvents lblConfirmPass As System.Windows.Forms.Label
+    Friend WithEvents lblNewPass As System.Windows.Forms.Label
+    Friend WithEvents lblOldPass As System.Windows.Forms.Label
 
     Friend WithEvents txtConfirmPass As System.Windows.Forms.TextBox
     Friend WithEvents txtNewPass As System.Windows.Forms.TextBox
@@ -16,9 +16,9 @@ Partial Class frmSettings
     Friend WithEvents chkAddTimeToFileName As System.Windows.Forms.CheckBox
     Friend WithEvents chkAddDateToFileName As System.Windows.Forms.CheckBox
     Friend WithEvents txtBackImageSuffix As System.Windows.Forms.TextBox
-    Friend WithEvents UltraLabel30 As System.Windows.Forms.Label
+    Friend WithEvents lblBackImageSuffix As System.Windows.Forms.Label
     Friend WithEvents txtFrontImageSuffix As System.Windows.Forms.TextBox
-    Friend WithEvents UltraLabel29 As System.Windows.Forms.Label
+    Friend WithEvents lblFrontImageSuffix As System.Windows.Forms.Label
     Friend WithEvents UltraGroupBox4 As System.Windows.Forms.GroupBox
     Friend WithEvents UltraCheckEditor3 As System.Windows.Forms.CheckBox
     Friend WithEvents UltraCheckEditor4 As System.Windows.Forms.CheckBox
