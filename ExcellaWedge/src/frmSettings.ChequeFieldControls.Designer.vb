@@ -14,7 +14,7 @@ Partial Class frmSettings
     Friend WithEvents btnDownChqNo As System.Windows.Forms.Button
     Friend WithEvents txtBSBFormat As System.Windows.Forms.TextBox
     Friend WithEvents chkBSBEdit As System.Windows.Forms.CheckBox
-    Friend WithEvents lblChequeNoEdit As System.Windows.Forms.Label
+    Friend WithEvents lblChequeNoFormat As System.Windows.Forms.Label
     Friend WithEvents lblBSB As System.Windows.Forms.Label
     Friend WithEvents grpFieldSettings As System.Windows.Forms.GroupBox
     Friend WithEvents txtFormatsBetweenSplits As System.Windows.Forms.TextBox

@@ -509,13 +509,13 @@ Partial Class frmSettings
         Me.chkBSBEdit.Name = "chkBSBEdit"
         Me.chkBSBEdit.Size = New System.Drawing.Size(26, 25)
         Me.chkBSBEdit.TabIndex = 65
-        Me.lblChequeNoEdit.Enabled = False
-        Me.lblChequeNoEdit.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblChequeNoEdit.Location = New System.Drawing.Point(15, 12)
-        Me.lblChequeNoEdit.Name = "lblChequeNoEdit"
-        Me.lblChequeNoEdit.Size = New System.Drawing.Size(118, 20)
-        Me.lblChequeNoEdit.TabIndex = 64
-        Me.lblChequeNoEdit.Text = "ChequeNo Format"
+        Me.lblChequeNoFormat.Enabled = False
+        Me.lblChequeNoFormat.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblChequeNoFormat.Location = New System.Drawing.Point(15, 12)
+        Me.lblChequeNoFormat.Name = "lblChequeNoFormat"
+        Me.lblChequeNoFormat.Size = New System.Drawing.Size(118, 20)
+        Me.lblChequeNoFormat.TabIndex = 64
+        Me.lblChequeNoFormat.Text = "ChequeNo Format"
         Me.lblBSB.Enabled = False
         Me.lblBSB.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblBSB.Location = New System.Drawing.Point(15, 64)
@@ -934,7 +934,7 @@ Partial Class frmSettings
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.gprMSRFormat.Controls.Add(Me.chkMsrEnableDuplicateDetection)
         Me.gprMSRFormat.Controls.Add(Me.nudMsrSplitPanTabs)
-        Me.gprMSRFormat.Controls.Add(Me.lvlMsrSplitPanTabsLabel)
+        Me.gprMSRFormat.Controls.Add(Me.lblMsrSplitPanTabsLabel)
         Me.gprMSRFormat.Controls.Add(Me.chkMsrSplitPan)
         Me.gprMSRFormat.Controls.Add(Me.nudMsrTrimEnd)
         Me.gprMSRFormat.Controls.Add(Me.Label14)

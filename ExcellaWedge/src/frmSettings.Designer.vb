@@ -121,7 +121,7 @@ Partial Class frmSettings
         Me.btnDownChqNo = New System.Windows.Forms.Button
         Me.txtBSBFormat = New System.Windows.Forms.TextBox
         Me.chkBSBEdit = New System.Windows.Forms.CheckBox
-        Me.lblChequeNoEdit = New System.Windows.Forms.Label
+        Me.lblChequeNoFormat = New System.Windows.Forms.Label
         Me.lblBSB = New System.Windows.Forms.Label
         Me.grpFieldSettings = New System.Windows.Forms.GroupBox
         Me.cmbTruncateDir = New System.Windows.Forms.ComboBox
@@ -183,7 +183,7 @@ Partial Class frmSettings
         Me.gprMSRFormat = New System.Windows.Forms.GroupBox
         Me.chkMsrEnableDuplicateDetection = New System.Windows.Forms.CheckBox
         Me.nudMsrSplitPanTabs = New System.Windows.Forms.NumericUpDown
-        Me.lvlMsrSplitPanTabsLabel = New System.Windows.Forms.Label
+        Me.lblMsrSplitPanTabsLabel = New System.Windows.Forms.Label
         Me.chkMsrSplitPan = New System.Windows.Forms.CheckBox
         Me.nudMsrTrimEnd = New System.Windows.Forms.NumericUpDown
         Me.Label14 = New System.Windows.Forms.Label
@@ -932,7 +932,7 @@ Partial Class frmSettings
         Me.tpChequeSettings.Controls.Add(Me.btnDownChqNo)
         Me.tpChequeSettings.Controls.Add(Me.txtBSBFormat)
         Me.tpChequeSettings.Controls.Add(Me.chkBSBEdit)
-        Me.tpChequeSettings.Controls.Add(Me.lblChequeNoEdit)
+        Me.tpChequeSettings.Controls.Add(Me.lblChequeNoFormat)
         Me.tpChequeSettings.Controls.Add(Me.lblBSB)
         Me.tpChequeSettings.Controls.Add(Me.grpFieldSettings)
         Me.tpChequeSettings.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

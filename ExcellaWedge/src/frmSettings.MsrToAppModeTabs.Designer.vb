@@ -31,14 +31,14 @@ Partial Friend Class frmSettings
         Me.nudMsrSplitPanTabs.TabIndex = 64
         Me.nudMsrSplitPanTabs.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
-        'lvlMsrSplitPanTabsLabel
+        'lblMsrSplitPanTabsLabel
         '
-        Me.lvlMsrSplitPanTabsLabel.AutoSize = True
-        Me.lvlMsrSplitPanTabsLabel.Location = New System.Drawing.Point(28, 294)
-        Me.lvlMsrSplitPanTabsLabel.Name = "lvlMsrSplitPanTabsLabel"
-        Me.lvlMsrSplitPanTabsLabel.Size = New System.Drawing.Size(66, 15)
-        Me.lvlMsrSplitPanTabsLabel.TabIndex = 63
-        Me.lvlMsrSplitPanTabsLabel.Text = "Tab Count:"
+        Me.lblMsrSplitPanTabsLabel.AutoSize = True
+        Me.lblMsrSplitPanTabsLabel.Location = New System.Drawing.Point(28, 294)
+        Me.lblMsrSplitPanTabsLabel.Name = "lblMsrSplitPanTabsLabel"
+        Me.lblMsrSplitPanTabsLabel.Size = New System.Drawing.Size(66, 15)
+        Me.lblMsrSplitPanTabsLabel.TabIndex = 63
+        Me.lblMsrSplitPanTabsLabel.Text = "Tab Count:"
         '
         'chkMsrSplitPan
         '

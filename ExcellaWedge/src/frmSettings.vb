@@ -6,7 +6,7 @@ Partial Friend Class frmSettings
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents nudMsrSplitPanTabs As System.Windows.Forms.NumericUpDown
-    Friend WithEvents lvlMsrSplitPanTabsLabel As System.Windows.Forms.Label
+    Friend WithEvents lblMsrSplitPanTabsLabel As System.Windows.Forms.Label
     Friend WithEvents cbAifMode As System.Windows.Forms.ComboBox
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents txtAifAppointerBranchName As System.Windows.Forms.TextBox
