@@ -249,8 +249,8 @@ Partial Friend Class frmSettings
         End Function
 
         Public Shared Function GetDescriptor(ByVal asnsSource As AifSequenceNumberSource) As AifSequenceNumberSourceDesc
-            For Each amd In GetList()
-                If amd.AifSequenceNumberSource = asnsSource Then Return amd
+            For Each asnsDesc In GetList()
+                If asnsDesc.AifSequenceNumberSource = asnsSource Then Return asnsDesc
             Next
             Return Nothing
         End Function
