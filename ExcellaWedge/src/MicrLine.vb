@@ -278,7 +278,7 @@ Public Class MicrLine
         _BsbOutput = Bsb
         _AccountOutput = Account
 
-        For Each field As clsOutputField In g_strFieldsFormatArr
+        For Each field As clsOutputField In g_arrFieldsFormat
             Select Case field.Name.ToLower
                 Case "<cheqno>"
                     If AuxDomestic IsNot Nothing Then

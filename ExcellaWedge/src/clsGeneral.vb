@@ -28,11 +28,11 @@ Friend Class clsGeneral
         Try
             ' Seeding four entries in fixed order keeps index 0 to 3 as cheque number, BSB,
             ' account number and amount, even when the file lacks a row or cannot be opened.
-            clsGlobal.g_strFieldsFormatArr.Clear()
-            clsGlobal.g_strFieldsFormatArr.Add(New clsOutputField("<CHEQNO>"))
-            clsGlobal.g_strFieldsFormatArr.Add(New clsOutputField("<BSB>"))
-            clsGlobal.g_strFieldsFormatArr.Add(New clsOutputField("<ACCNO>"))
-            clsGlobal.g_strFieldsFormatArr.Add(New clsOutputField("<VALUE>"))
+            clsGlobal.g_arrFieldsFormat.Clear()
+            clsGlobal.g_arrFieldsFormat.Add(New clsOutputField("<CHEQNO>"))
+            clsGlobal.g_arrFieldsFormat.Add(New clsOutputField("<BSB>"))
+            clsGlobal.g_arrFieldsFormat.Add(New clsOutputField("<ACCNO>"))
+            clsGlobal.g_arrFieldsFormat.Add(New clsOutputField("<VALUE>"))
 
             Using srFormatFile As New System.IO.StreamReader(strFormatFilePath)
                 ' The first line is the whole output layout, not a field row. On an empty file
@@ -57,13 +57,13 @@ Friend Class clsGeneral
                             ' repeated name overwrites the earlier row.
                             Select Case strFileIO(0).ToLower
                                 Case "<cheqno>"
-                                    clsGlobal.g_strFieldsFormatArr(0) = objTempOutputField
+                                    clsGlobal.g_arrFieldsFormat(0) = objTempOutputField
                                 Case "<bsb>"
-                                    clsGlobal.g_strFieldsFormatArr(1) = objTempOutputField
+                                    clsGlobal.g_arrFieldsFormat(1) = objTempOutputField
                                 Case "<accno>"
-                                    clsGlobal.g_strFieldsFormatArr(2) = objTempOutputField
+                                    clsGlobal.g_arrFieldsFormat(2) = objTempOutputField
                                 Case "<value>"
-                                    clsGlobal.g_strFieldsFormatArr(3) = objTempOutputField
+                                    clsGlobal.g_arrFieldsFormat(3) = objTempOutputField
                             End Select
                         End If
                     End If

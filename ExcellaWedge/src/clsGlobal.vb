@@ -12,6 +12,6 @@ Friend Class clsGlobal
     ''' <summary>
     ''' Capacity only; stays empty until LoadFormat fills it.
     ''' </summary>
-    Public Shared g_strFieldsFormatArr As New ArrayList(4)
+    Public Shared g_arrFieldsFormat As New ArrayList(4)
     Public Shared g_objMSR As clsMSR = Nothing
 End Class

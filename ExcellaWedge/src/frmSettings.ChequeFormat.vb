@@ -25,7 +25,7 @@ Partial Friend Class frmSettings
             stwWriter.WriteLine(g_strFinalFormat)
 
             'Write individual Fields..
-            For Each objFormatFld In g_strFieldsFormatArr
+            For Each objFormatFld In g_arrFieldsFormat
                 ' Each line holds seventeen values in this fixed order, joined with commas and not
                 ' quoted. FormatsBetweenSplits is free text from txtFormatsBetweenSplits, so a
                 ' comma typed there adds a column. Booleans are written as True or False,
@@ -80,8 +80,8 @@ Partial Friend Class frmSettings
         Dim objFormatFld As clsOutputField
         Dim booResult As Boolean = True
 
-        If g_strFieldsFormatArr.Count > 0 Then
-            For Each objFormatFld In g_strFieldsFormatArr
+        If g_arrFieldsFormat.Count > 0 Then
+            For Each objFormatFld In g_arrFieldsFormat
                 If objFormatFld.Name = strFormatName Then
                     'Max Length
                     If objFormatFld.MaxLength <> 999 Then
@@ -424,13 +424,13 @@ Partial Friend Class frmSettings
         Dim objFormatFld As clsOutputField
         Dim booResult As Boolean = True
 
-        If g_strFieldsFormatArr.Count = 0 Then
+        If g_arrFieldsFormat.Count = 0 Then
             booResult = False
         End If
 
         If chkChequeNoEdit.Checked Then
-            For intCount As Integer = 0 To g_strFieldsFormatArr.Count - 1
-                objFormatFld = CType(g_strFieldsFormatArr(intCount), clsOutputField)
+            For intCount As Integer = 0 To g_arrFieldsFormat.Count - 1
+                objFormatFld = CType(g_arrFieldsFormat(intCount), clsOutputField)
                 ' The loop does not stop at a match, so every entry with this name receives the
                 ' same settings.
                 If objFormatFld.Name.Equals("<CHEQNO>") Then
@@ -521,12 +521,12 @@ Partial Friend Class frmSettings
 
                     ' -1 is stored when no truncate direction is selected.
                     objFormatFld.TruncateFrom = cmbTruncateDir.SelectedIndex
-                    g_strFieldsFormatArr(intCount) = objFormatFld
+                    g_arrFieldsFormat(intCount) = objFormatFld
                 End If
             Next
         ElseIf chkBSBEdit.Checked Then
-            For intCount As Integer = 0 To g_strFieldsFormatArr.Count - 1
-                objFormatFld = CType(g_strFieldsFormatArr(intCount), clsOutputField)
+            For intCount As Integer = 0 To g_arrFieldsFormat.Count - 1
+                objFormatFld = CType(g_arrFieldsFormat(intCount), clsOutputField)
                 If objFormatFld.Name.Equals("<BSB>") Then
                     'Max Length
                     If txtMaxLength.Text.Length = 0 Then
@@ -607,12 +607,12 @@ Partial Friend Class frmSettings
                     End If
 
                     objFormatFld.TruncateFrom = cmbTruncateDir.SelectedIndex
-                    g_strFieldsFormatArr(intCount) = objFormatFld
+                    g_arrFieldsFormat(intCount) = objFormatFld
                 End If
             Next
         ElseIf chkAccNoEdit.Checked Then
-            For intCount As Integer = 0 To g_strFieldsFormatArr.Count - 1
-                objFormatFld = CType(g_strFieldsFormatArr(intCount), clsOutputField)
+            For intCount As Integer = 0 To g_arrFieldsFormat.Count - 1
+                objFormatFld = CType(g_arrFieldsFormat(intCount), clsOutputField)
                 If objFormatFld.Name.Equals("<ACCNO>") Then
                     'Max Length
                     If txtMaxLength.Text.Length = 0 Then
@@ -693,12 +693,12 @@ Partial Friend Class frmSettings
                     End If
 
                     objFormatFld.TruncateFrom = cmbTruncateDir.SelectedIndex
-                    g_strFieldsFormatArr(intCount) = objFormatFld
+                    g_arrFieldsFormat(intCount) = objFormatFld
                 End If
             Next
         ElseIf chkValueEdit.Checked Then
-            For intCount As Integer = 0 To g_strFieldsFormatArr.Count - 1
-                objFormatFld = CType(g_strFieldsFormatArr(intCount), clsOutputField)
+            For intCount As Integer = 0 To g_arrFieldsFormat.Count - 1
+                objFormatFld = CType(g_arrFieldsFormat(intCount), clsOutputField)
                 If objFormatFld.Name.Equals("<VALUE>") Then
                     'Max Length
                     If txtMaxLength.Text.Length = 0 Then
@@ -779,7 +779,7 @@ Partial Friend Class frmSettings
                     End If
 
                     objFormatFld.TruncateFrom = cmbTruncateDir.SelectedIndex
-                    g_strFieldsFormatArr(intCount) = objFormatFld
+                    g_arrFieldsFormat(intCount) = objFormatFld
                 End If
             Next
         End If

@@ -343,7 +343,7 @@ Module modDataOutput
     ''' </summary>
     Private Function GetField(ByVal strFieldName As String) As clsOutputField
         Dim fField As clsOutputField
-        For Each fField In g_strFieldsFormatArr
+        For Each fField In g_arrFieldsFormat
             If fField.Name.Equals(strFieldName, StringComparison.CurrentCultureIgnoreCase) Then
                 Return fField
             End If
