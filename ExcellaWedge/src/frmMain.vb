@@ -322,7 +322,7 @@ Friend Class frmMain
         End If
     End Sub
 
-    Private Delegate Sub DelegateSetMenuItemVisible(ByVal blnEnabled As Boolean)
+    Private Delegate Sub DelegateSetMenuItemVisible(ByVal blnVisible As Boolean)
     Public Property ActivateDeviceMenuItemVisible As Boolean
         Get
             Return mnuTrayActivateDevice.Visible
